@@ -1,0 +1,143 @@
+using System;
+using System.Runtime.CompilerServices;
+using System.Net;
+using System.Net.Sockets;
+using System.Security.Permissions;
+
+namespace Fenneza
+{
+    /// <summary>
+    /// Keeps a single TCP connection and reads in a loop: a 12-byte header, then the payload whose
+    /// size the header gives.
+    /// </summary>
+    public sealed class FennezaGateway
+    {
+        public delegate void DataSendHandler(FennezaPacket Packet, double ClockTick);
+        public delegate void PacketErrorHandler(object sender, string str);
+        public delegate void DataAvaliableHandler(FennezaPacket Packet, double ClockTick);
+
+        public event DataSendHandler DataSent;
+        public event DataAvaliableHandler DataAvaliable;
+        public event PacketErrorHandler PacketError;
+
+        protected TcpClient Server;
+        private bool ReadyToSend;
+
+        #region public
+        public FennezaGateway(IPAddress IPAddr, int port)
+        {
+
+            try
+            {
+                ReadyToSend = true;
+                Server = new TcpClient(IPAddr.ToString(), port);
+                // A timeout of 0 means no receive timeout.
+                Server.ReceiveTimeout = 0;
+                ServerStream = Server.GetStream();
+                RecvBuffer = new byte[HeaderSize];
+                // The read loop starts here, so DataAvaliable handlers should be attached as early
+                // as possible.
+                ServerStream.BeginRead(RecvBuffer, 0, RecvBuffer.Length, new AsyncCallback(HeaderCallback), Server);
+            }
+            catch (Exception e)
+            {
+                throw new Exception("Can not establish the connection.", e);
+            }
+        }
+
+        public void SendPacket(FennezaPacket Packet)
+        {
+            if (ReadyToSend)
+            {
+                // A copy is sent so later changes by the caller do not alter the packet given to
+                // DataSent.
+                OutgoingPacket = Packet.Copy();
+                byte[] AsyncBuffer = OutgoingPacket.ToByteArray();
+                ServerStream.BeginWrite(AsyncBuffer, 0, AsyncBuffer.Length, new AsyncCallback(SendCallback), OutgoingPacket);
+            }
+            else
+            {
+                throw new Exception("Socket not open.");
+            }
+        }
+
+        public void Close()
+        {
+            ReadyToSend = false;
+            ServerStream.Close();
+            Server.Close();
+        }
+
+        #endregion
+
+        #region private
+
+        FennezaPacket IncomingPacket = new FennezaPacket();
+        FennezaPacket OutgoingPacket = new FennezaPacket();
+
+        protected NetworkStream ServerStream;
+        protected byte HeaderSize = 12;
+        private byte[] RecvBuffer;
+
+        private void HeaderCallback(IAsyncResult ar)
+        {
+            try
+            {
+                //Parse header & get payload length
+                Int16 payloadlength = IncomingPacket.ParseHeader(RecvBuffer);
+                // The header buffer is swapped for a payload buffer sized by the header; the
+                // callbacks rely on this field being replaced.
+                RecvBuffer = new byte[payloadlength];
+
+                //recv payload
+                if (payloadlength > 0)
+                {
+                    ServerStream.BeginRead(RecvBuffer, 0, payloadlength, new AsyncCallback(PayloadCallback), IncomingPacket);
+                }
+                else
+                {
+                    //seek next header
+                    ServerStream.BeginRead(RecvBuffer, 0, RecvBuffer.Length, new AsyncCallback(HeaderCallback), Server);
+                }
+            }
+            catch (System.Exception)
+            {
+                // After a bad header, reading starts again at the next 12 bytes; a stream that has
+                // slipped out of alignment stays out.
+                RecvBuffer = new byte[HeaderSize];
+                ServerStream.BeginRead(RecvBuffer, 0, RecvBuffer.Length, new AsyncCallback(HeaderCallback), Server);
+            }
+
+        }
+
+        private void PayloadCallback(IAsyncResult ar)
+        {
+            FennezaPacket MyData = (FennezaPacket)ar.AsyncState;
+            double ClockTickS;
+
+            try
+            {
+                // Ticks divided by 10,000,000 gives whole seconds, because integer division
+                // happens before the value becomes a double.
+                ClockTickS = RTools.Util.HighResClock.NowTicks / 10000000;
+                // Stores the payload as hex text, two chars per received byte.
+                MyData.PayloadByteArray = RecvBuffer;
+                RecvBuffer = new byte[HeaderSize];
+                ServerStream.BeginRead(RecvBuffer, 0, HeaderSize, new AsyncCallback(HeaderCallback), Server);
+            }
+            catch (Exception e)
+            {
+                throw new Exception("Invalid Payload.", e);
+            }
+            // Raised on the I/O thread, and it throws if no handler is attached.
+            DataAvaliable(MyData, ClockTickS);
+        }
+
+        private void SendCallback(IAsyncResult ar)
+        {
+            FennezaPacket MyData = (FennezaPacket)ar.AsyncState;
+            if (DataSent != null) { DataSent(MyData, 0); }
+        }
+        #endregion
+    }
+}
