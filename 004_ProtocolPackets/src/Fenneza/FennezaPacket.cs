@@ -71,8 +71,8 @@ namespace Fenneza
         ///<exception>Thrown when an input argument does not comply with the Fenneza Packet defenition.</exception>
         public void ParsePacket(byte[] Packet)
         {
-            // Length is read as high * 255 + low, not * 256; e.g. bytes 01 02 give 257, not 258.
-            Int16 lengthbyte = (Int16)((Packet[2] * 255) + Packet[3]);
+            // Length is read as high * 256 + low; e.g. bytes 01 02 give 258.
+            Int16 lengthbyte = (Int16)((Packet[2] * 256) + Packet[3]);
 
             // The whole array must be exactly header plus payload; e.g. a length of 5 needs 17
             // bytes.
@@ -85,10 +85,9 @@ namespace Fenneza
             {
                 mPacketType = (FennezaPacketType)Packet[0];
                 mPacketOption = (FennezaPacketOption)Packet[1];
-                // Bytes 4-7 go into the mS field here, while ToByteArray writes the S timestamp
-                // into bytes 4-7.
-                mTimeStampmS = (Packet[4] * 16777215) + (Packet[5] * 65535) + (Packet[6] * 255) + Packet[7];
-                mTimeStampS = (Packet[8] * 16777215) + (Packet[9] * 65535) + (Packet[10] * 255) + Packet[11];
+                // Bytes 4-7 hold the S timestamp and bytes 8-11 the mS one, as ToByteArray writes them.
+                mTimeStampS = (Packet[4] * 16777216) + (Packet[5] * 65536) + (Packet[6] * 256) + Packet[7];
+                mTimeStampmS = (Packet[8] * 16777216) + (Packet[9] * 65536) + (Packet[10] * 256) + Packet[11];
                 mPayload = "";
 
                 for (int i = 12; i < Packet.Length; i++)
@@ -122,11 +121,10 @@ namespace Fenneza
                 mPacketType = (FennezaPacketType)Header[0];
                 mPacketOption = (FennezaPacketOption)Header[1];
 
-                // The same * 255 rule as ParsePacket applies, so this value may be smaller than
-                // the sender's true length.
-                mlength = (Int16)((Header[2] * 255) + Header[3]);
-                mTimeStampmS = (Header[4] * 16777215) + (Header[5] * 65535) + (Header[6] * 255) + Header[7];
-                mTimeStampS = (Header[8] * 16777215) + (Header[9] * 65535) + (Header[10] * 255) + Header[11];
+                // The same * 256 rule as ParsePacket applies.
+                mlength = (Int16)((Header[2] * 256) + Header[3]);
+                mTimeStampS = (Header[4] * 16777216) + (Header[5] * 65536) + (Header[6] * 256) + Header[7];
+                mTimeStampmS = (Header[8] * 16777216) + (Header[9] * 65536) + (Header[10] * 256) + Header[11];
 
                 // Clears any earlier payload so a reused instance does not keep the last packet's
                 // data.

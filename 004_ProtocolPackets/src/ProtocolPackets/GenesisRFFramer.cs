@@ -47,8 +47,8 @@ namespace ProtocolPackets
                 }
 
                 // ReadLine blocks until a line ends, so this handler may wait on the serial event
-                // thread.
-                RecieveBuffer += m_SerialPort.ReadLine();
+                // thread. ReadLine drops the "\n", so it is put back to mark the end of the line.
+                RecieveBuffer += m_SerialPort.ReadLine() + "\n";
                 string str = "";
                 bool linefull = false;
 
@@ -63,16 +63,14 @@ namespace ProtocolPackets
 
                 for (Int16 i = 0; i <= RecieveBuffer.Length - 1; i++)
                 {
-                    // This compares a one-char substring with the two-char text "/n", so the
-                    // condition is always true.
-                    if (RecieveBuffer.Substring(i, 1) != "/n")
+                    if (RecieveBuffer.Substring(i, 1) != "\n")
                     {
                         str += RecieveBuffer.Substring(i, 1);
                     }
                     else
                     {
                         linefull = true;
-                        return;
+                        break;
                     }
                 }
 

@@ -4,132 +4,6 @@ using System.Windows.Forms;
 namespace ProtocolPackets
 {
 	/// <summary>
-	/// This enumeration is used for validating messages recieved from the Radar recievers.
-	/// </summary>
-	public enum Op_Codes			/* Command and Payload information for any message received by the Data Translator */
-	{
-		CMD_NONE	= 0x00,		/* invalid command */
-		CMD_GET		= 0x01,		/* get a piece of data (see values below) */
-		CMD_SET		= 0x02,		/* set a mechanism (key in payload below) */
-		CMD_MASTER	= 0x03,		/* have node list my Id as Network Master */
-		CMD_TRACE	= 0x04,		/* do 2-way packet trace; send results */
-		CMD_BIND	= 0x05,		/* bind; all local sensors self-register */
-		CMD_SACK	= 0x06,		/* send back ack if you got this */
-		CMD_SNACK	= 0x07,		/* send back nak if you can't get there */
-		CMD_SENS	= 0x08,		/* Request/ESN with key below */
-		CMD_RESET	= 0x09,		/* reset (various levels; some local some remote) */
-		CMD_LOCALE	= 0x0A,		/* Return Master Id, NetId, ESN */
-		CMD_IO		= 0x0B, 	/* universal addr to addr hex transfer for UART use */
-		CMD_IOACK	= 0x0C,		/* ack ditto */
-		CMD_DAT		= 0x0D,		/* universal addr to addr hex transfer test pkt */
-		CMD_DATACK	= 0x0E,		/* ack ditto */
-		CMD_SENSOR	= 0xFE,		/* Sensor data message */
-		CMD_OUTPUT  = 0xFF,		/* Output comand */
-	};
-	public enum Parameters_Attributes	/* A byte Key in a Payload; tells what to get, set */
-	{
-		NONE			= 0x00,		/* invalid key */
-		PAR_LH			= 0x01,		/* Local host */
-		ATTR_ESN		= 0x02,		/* Equipment serial number */
-		ATTR_MID		= 0x03,		/* Master Id */
-		PAR_NID			= 0x04,		/* Network Id */
-		PAR_TARP_L		= 0x05,		/* Tarp parameter (level) */
-		PAR_TARP_S		= 0x06,		/* Tarp paramter (slack) */
-		PAR_TARP_R		= 0x07,		/* Tarp parameter (route recovery) */
-		PAR_TARP_F		= 0x08,		/* Tarp parameter (forwarding) */
-		PAR_BEAC		= 0x09,		/* Beacon frequency */
-		PAR_CON			= 0x0A,		/* Connectivity audit data (freq, warn, bad, missed */
-		PAR_RF			= 0x0B,		/* Status txrx; 2bits: tx on/off, rx on/off */
-		PAR_ALRM_DONT	= 0x0C,		/* Optional "don't tell" entryon the sensor node. */
-		PAR_STAT_REP	= 0x0D,		/* Status report paramer (freq, pos/neg, time to next */
-		PAR_RETRY		= 0x0E,		/* # of tries, timeout for end to end reliability */
-		PAR_AUTOACK		= 0x0F,		/* Auto-acknowledgments (master) */
-		ATTR_UPTIME		= 0x10,		/* in seconds */
-		ATTR_BRIDGE		= 0x11,		/* # of registered ESNs, # of statuses reported */
-		ATTR_RSSI		= 0x12,		/* read rssi of received data pkt from the Master */
-		ATTR_MSG_COUNT_T= 0x13,		/* Messaging counters (tarp_rcv,_snd,_fwd) */
-		PAR_RFPWR		= 0x14,		/* power level (0-7, def. 3) */
-		ATTR_MEM1		= 0x15,		/* Memory statistics (memfree, stackfree) */
-		ATTR_MEM2		= 0x16,		/* Memory statistics (maxfree, staticsize) */
-		PAR_ENCR_M		= 0x17,		/* Encryption mode */
-		PAR_ENCR_K		= 0x18,		/* Encryption key */
-		PAR_ENCR_D		= 0x19,		/* Encryption data (mode,key) */
-		ATTR_SYSVER		= 0x1A,		/* System version, Sensor version */
-		ATTR_NHOOD		= 0x1B,		/* Neighbors */
-		PAR_BINDER		= 0x1C,		/* The node binds new nodes or not. */
-		PAR_UART		= 0x1D,		/* UART speed. */
-		PAR_CYC_CTRL	= 0x1E,		/* Duty cycle control */
-		PAR_CYC_SLEEP	= 0x1F,		/* Duty cycle sleep period */
-		PAR_CYC_M_SYNC	= 0x20,		/* Duty cycle master sync period */
-		PAR_CYC_M_REST	= 0x21,		/* Duty cycle master rest period */
-		ATTR_CYC_LEFT	= 0x22,		/* Duty cycle current state */		
-		PAR_CMD_MODE	= 0x23,		/* Command mode/ data mode */
-		PAR_UART_IN		= 0x24,		/* When 0, UART input is ignored */
-		PAR_RSSI_THOLD	= 0x25,		/* RSSI threashold for SPD cache updates */
-		PAR_TARP_D		= 0x26		/* Drop Packets with weak RSSI */
-	};
-	public enum return_Codes		
-	{
-		RC_NONE		= 0xFF,		/* No Return */
-		RC_OK 	 	= 0x00,		/* no data or values returned */
-		RC_OKRET	= 0x01,		/* data/values returned */
-		RC_ERES		= 0x02,		/* memory or queue space problems */
-		RC_ENET		= 0x03,		/* error state: not running or not initialized */
-		RC_EMAS		= 0x04,		/* error state: not the master */
-		RC_ECMD		= 0x05,		/* unknown command, parameter */
-		RC_EPAR		= 0x06,		/* invalid (bad) parameter */
-		RC_EVAL		= 0x07,		/* invalid (bad) value */
-		RC_ELEN		= 0x08,		/* received (sub)string of wrong length */
-		RC_EADDR	= 0x09,		/* bad address */
-	};
-
-	/// <summary>
-	/// This enumeration is used for determining the output type being sent from the 
-	/// Radar server.
-	/// </summary>
-	public enum OutputType
-	{
-		MSG_NONE		= 0x00,		/* Invalid message */
-		MSG_TRACEACK	= 0x03,		/* output from a "2way" trace */
-		MSG_BINDREQ		= 0x06,		/* bind request */
-		MSG_BR			= 0x08,		/* bridge report */
-		MSG_ALRM		= 0x09,		/* Sensor alarm; ESN */
-		MSG_ST			= 0x0A,		/* detailed bridge report */
-		MSG_NHACK		= 0x0E,		/* output from a neighborhood command */
-		MSG_TRACEFACK	= 0x10,		/* to node */
-		MSG_TRACEBACK	= 0x12,		/* from node */
-		MSG_IO			= 0x13,		/* bytes from another node */
-		MSG_DATA		= 0x15,		/* bytes from another node -- test packet */
-		MSG_DATAACK		= 0x16,		/* ack ditto */
-	};
-
-	/// <summary>
-	/// This enumeration is used for determining the diagnostic level of the message
-	/// being sent from the Radar server via the serial port.
-	/// </summary>
-	public enum DiagnosticLevel
-	{
-		System_Err		= 0x00,		/* system trace errors */
-		System_Msg		= 0x01,		/* system trace messages */
-		Fatal_Err		= 0x02,		/* Fatal errors requiring re-start or re-initialization */
-		Tarp_Err		= 0x08,		/* tarp trace errors */
-		UART_Err		= 0x09,		/* uart trace errors */
-		Debug_Msg		= 0x0A,		/* Diagnostic trace messages */
-		Memory_Err		= 0x0E,		/* Memory /queue trace */
-		Trace_Msg		= 0x0F,		/* Ordinary packet tracing */
-	};
-
-	public enum SensorStatus
-	{
-		Battery_OK	= 0x01,			/* "don't care."	Battery voltage above minimum level.		(module dependent) */
-		Supervised	= 0x02,			/* Sensor included in supervision list.		(module dependent) */
-		Reserved	= 0x04,			/* "don't care."	(module dependent) */
-		Stealth_Mode	= 0x08,			/* Peer to Peer mode different from that configured in sensor.		(module dependent) */
-		Tamper		= 0x40,			/* "don't care."	Physical tamper alarm.	(module dependent) */
-		Test		= 0x80			/* "don't care."	Programmatic test alarm; to test the platform.		(module dependent) */
-	};
-
-	/// <summary>
 	/// This abstract class defines all of the common variables and methods for the 
 	/// other 4 packet type classes: Instruction, Response, Sensor Data and message Output.
 	/// </summary>
@@ -547,6 +421,12 @@ namespace ProtocolPackets
 					return Parameters_Attributes.PAR_RSSI_THOLD;
 				case "26":
 					return Parameters_Attributes.PAR_TARP_D;
+				case "27":
+					return Parameters_Attributes.BRIDGE_ROUTER;
+				case "28":
+					return Parameters_Attributes.ENABLED;
+				case "29":
+					return Parameters_Attributes.SAVE_TO_FLASH;
 				default:
 					return Parameters_Attributes.NONE;
 			}

@@ -1,0 +1,59 @@
+using System.Net;
+using System.Net.Sockets;
+using System.Threading;
+using Fenneza;
+using Xunit;
+
+public class FennezaTests {
+    [Fact]
+    public void GatewaySendsPacketsAndHandsOnWhatTheGatewaySends() {
+        var listener = new TcpListener(IPAddress.Loopback, 0);
+        listener.Start();
+        try {
+            var gateway = new FennezaGateway(IPAddress.Loopback, ((IPEndPoint)listener.LocalEndpoint).Port);
+            FennezaPacket received = null;
+            var arrived = new ManualResetEvent(false);
+            gateway.DataAvaliable += (packet, tick) => { received = packet.Copy(); arrived.Set(); };
+            // The connection stays open: the gateway's read loop never ends by itself.
+            TcpClient peer = listener.AcceptTcpClient();
+            {
+                NetworkStream stream = peer.GetStream();
+                stream.ReadTimeout = 5000;
+
+                var outgoing = new FennezaPacket(FennezaPacketType.CLI_INJECT, FennezaPacketOption.SNIFF_RFM, "0A1B") { TimeStampS = 7, TimeStampmS = 300 };
+                gateway.SendPacket(outgoing);
+                byte[] wire = new byte[14];
+                for (int got = 0; got < wire.Length; ) got += stream.Read(wire, got, wire.Length - got);
+                Assert.Equal(outgoing.ToByteArray(), wire);
+
+                // More than 255 payload bytes, so the length's high byte counts.
+                var incoming = new FennezaPacket(FennezaPacketType.MNM_Packet, FennezaPacketOption.SNIFF_QSA, new string('5', 598) + "C3") { TimeStampS = 0x01020304, TimeStampmS = 0x00FF0001 };
+                byte[] bytes = incoming.ToByteArray();
+                stream.Write(bytes, 0, bytes.Length);
+                Assert.True(arrived.WaitOne(5000));
+            }
+            Assert.Equal(FennezaPacketType.MNM_Packet, received.Type);
+            Assert.Equal(FennezaPacketOption.SNIFF_QSA, received.Option);
+            Assert.Equal(0x01020304, received.TimeStampS);
+            Assert.Equal(0x00FF0001, received.TimeStampmS);
+            Assert.Equal(300, received.Lenght);
+            Assert.Equal(new string('5', 598) + "C3", received.Payload);
+        } finally {
+            listener.Stop();
+        }
+    }
+
+    [Fact]
+    public void ParsePacketReadsWhatToByteArrayWrites() {
+        var packet = new FennezaPacket(FennezaPacketType.CLI_AUTH, FennezaPacketOption.SNIFF_BOTH, "ABC") { PayloadIsASCII = true, TimeStampS = 258, TimeStampmS = 65537 };
+        var parsed = new FennezaPacket();
+        parsed.ParsePacket(packet.ToByteArray());
+        Assert.Equal(258, parsed.TimeStampS);
+        Assert.Equal(65537, parsed.TimeStampmS);
+        Assert.Equal("ABC", parsed.Payload);
+
+        byte[] shortPacket = packet.ToByteArray();
+        System.Array.Resize(ref shortPacket, shortPacket.Length - 1);
+        Assert.Throws<System.Exception>(() => new FennezaPacket().ParsePacket(shortPacket));
+    }
+}
