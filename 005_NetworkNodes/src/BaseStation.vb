@@ -400,6 +400,9 @@ Public Class BaseStation
                 If resp.IsResponse(ASCII_STR) Then
                     'If the str is valid, parse the response
                     resp.ParseASCIIString(ASCII_STR)
+                    If InitializingNode = True Then
+                        InitializeNodeCont(resp)
+                    End If
                     'If we are finding an ID do something
                     If ConfiguringHost = True Then
                         ConfigureHostCont(resp)
@@ -580,10 +583,10 @@ Public Class BaseStation
                 NetworkNodes.Add(Me.NodeId.ToString)
                 'Create the instruction variable array
                 NeighborHoodInst = New Instruction
-                NeighborHoodInst.OpCode = Op_Codes.FIND_NEIGHBOR
+                NeighborHoodInst.OpCode = Op_Codes.CMD_GET
                 NeighborHoodInst.OpRef = 0
                 NeighborHoodInst.Payload = ""
-                NeighborHoodInst.PayloadCmd = Parameters_Attributes.NEIGHBOR_TABLE
+                NeighborHoodInst.PayloadCmd = Parameters_Attributes.ATTR_NHOOD
                 NeighborHoodInst.ToNode = ""
                 NetworkSearch = True
                 'Start the network search
@@ -641,6 +644,53 @@ Public Class BaseStation
         End Try
     End Sub
 #End Region
+#Region "Initialize Node"
+    ''' <summary>
+    ''' Flag, callback and timer of the node initialization macro.
+    ''' </summary>
+    Private InitializingNode As Boolean
+    Private InitializeNodeCallback As MacroCallback
+    Protected WithEvents InitializeNodeTimeOutTimer As New System.Timers.Timer
+    ''' <summary>
+    ''' Resets the state machines and asks the node on the port (0000) for its locale. The reply sets
+    ''' NodeId and ESN and calls back "Initialize Node" True; no reply within 5 seconds calls back False.
+    ''' </summary>
+    Public Sub InitializeNode(ByVal Callback As MacroCallback)
+        ResetAllMembers()
+        InitializeNodeCallback = Callback
+        MacroInst.OpRef = "81"
+        MacroInst.OpCode = Op_Codes.CMD_LOCALE
+        MacroInst.PayloadCmd = Parameters_Attributes.NONE
+        MacroInst.Payload = ""
+        MacroInst.ToNode = "0000"
+        InitializingNode = True
+        InitializeNodeTimeOutTimer.Interval = 5000
+        InitializeNodeTimeOutTimer.Enabled = True
+        Comm.SendMessage(MacroInst.GetASCIIStr)
+    End Sub
+    Private Sub InitializeNodeCont(ByVal resp As ProtocolPackets.Response)
+        Try
+            If resp.OpCode = Op_Codes.CMD_LOCALE Then
+                InitializeNodeTimeOutTimer.Enabled = False
+                InitializingNode = False
+                NodeId = resp.FrmNode
+                ESN = resp.Payload.Substring(0, 8)
+                InitializeNodeCallback.Invoke("Initialize Node", True)
+            End If
+        Catch modexception As Exception
+            InitializeNodeTimeOutTimer.Enabled = False
+            InitializingNode = False
+            InitializeNodeCallback.Invoke("Initialize Node", False)
+        End Try
+    End Sub
+    Private Sub InitializeNodeTimeOut(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles InitializeNodeTimeOutTimer.Elapsed
+        InitializeNodeTimeOutTimer.Enabled = False
+        If InitializingNode Then
+            InitializingNode = False
+            InitializeNodeCallback.Invoke("Initialize Node", False)
+        End If
+    End Sub
+#End Region
 #Region "Configure Master"
     ''' <summary>
     ''' This function is used the create the sequence of commands that
@@ -656,7 +706,7 @@ Public Class BaseStation
             ' Steps are chained by OpRef "90" to "97", and each reply selects the next
             ' instruction. MacroInst is shared by the binding, duty cycle, pin and edge detect
             ' macros, so starting one of them during host setup changes what is sent from here.
-            If resp.OpRef = "90" And resp.OpCode = Op_Codes.GET_STATUS_REQ Then
+            If resp.OpRef = "90" And resp.OpCode = Op_Codes.CMD_LOCALE Then
                 'Store the node id
                 NodeId = resp.FrmNode
                 ' ESN is the first 8 characters of the status payload. A shorter payload throws,
@@ -664,50 +714,50 @@ Public Class BaseStation
                 ESN = resp.Payload.Substring(0, 8)
                 'Continue the configuration.
                 MacroInst.OpRef = "91"
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-                MacroInst.PayloadCmd = Parameters_Attributes.NETWORK_ID
+                MacroInst.OpCode = Op_Codes.CMD_SET
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_NID
                 MacroInst.Payload = mnetid
                 MacroInst.ToNode = m_nodeId
-            ElseIf resp.OpRef = "91" And resp.PayloadCmd = Parameters_Attributes.NETWORK_ID Then
+            ElseIf resp.OpRef = "91" And resp.PayloadCmd = Parameters_Attributes.PAR_NID Then
                 MacroInst.OpRef = "92"
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-                MacroInst.PayloadCmd = Parameters_Attributes.PARENT_NODE_ID
+                MacroInst.OpCode = Op_Codes.CMD_SET
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_LH
                 MacroInst.Payload = mLH
                 MacroInst.ToNode = m_nodeId
-            ElseIf resp.OpRef = "92" And resp.PayloadCmd = Parameters_Attributes.PARENT_NODE_ID Then
+            ElseIf resp.OpRef = "92" And resp.PayloadCmd = Parameters_Attributes.PAR_LH Then
                 MacroInst.OpRef = "93"
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-                MacroInst.PayloadCmd = Parameters_Attributes.PARENT_CONNECTIVITY
+                MacroInst.OpCode = Op_Codes.CMD_SET
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_CON
                 MacroInst.Payload = mParCon
                 MacroInst.ToNode = m_nodeId
-            ElseIf resp.OpRef = "93" And resp.PayloadCmd = Parameters_Attributes.PARENT_CONNECTIVITY Then
+            ElseIf resp.OpRef = "93" And resp.PayloadCmd = Parameters_Attributes.PAR_CON Then
                 MacroInst.OpRef = "94"
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-                MacroInst.PayloadCmd = Parameters_Attributes.ENCRYPTION_MODE
+                MacroInst.OpCode = Op_Codes.CMD_SET
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_ENCR_M
                 MacroInst.Payload = mEncr_M
                 MacroInst.ToNode = m_nodeId
             ElseIf resp.OpRef = "94" Then
                 MacroInst.OpRef = "95"
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-                MacroInst.PayloadCmd = Parameters_Attributes.ENCRYPTION_KEY
+                MacroInst.OpCode = Op_Codes.CMD_SET
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_ENCR_K
                 MacroInst.Payload = mEncr_K
                 MacroInst.ToNode = m_nodeId
             ElseIf resp.OpRef = "95" Then
                 MacroInst.OpRef = "96"
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-                MacroInst.PayloadCmd = Parameters_Attributes.BEACON_FREQUENCY_MSB
+                MacroInst.OpCode = Op_Codes.CMD_SET
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_BEAC
                 MacroInst.Payload = mBeacFreq
                 MacroInst.ToNode = m_nodeId
 
-            ElseIf resp.OpRef = "96" And resp.PayloadCmd = Parameters_Attributes.BEACON_FREQUENCY_MSB Then
+            ElseIf resp.OpRef = "96" And resp.PayloadCmd = Parameters_Attributes.PAR_BEAC Then
                 MacroInst.OpRef = "97"
-                MacroInst.OpCode = Op_Codes.COMMAND_REQUEST
+                MacroInst.OpCode = Op_Codes.CMD_MASTER
                 ' Step "97" is a COMMAND_REQUEST to node "0000" with an empty payload. Its echo
                 ' finishes the host setup.
                 MacroInst.ToNode = "0000"
-                MacroInst.PayloadCmd = Parameters_Attributes.NULL
+                MacroInst.PayloadCmd = Parameters_Attributes.NONE
                 MacroInst.Payload = ""
-            ElseIf resp.OpRef = "97" And resp.OpCode = Op_Codes.COMMAND_REQUEST Then
+            ElseIf resp.OpRef = "97" And resp.OpCode = Op_Codes.CMD_MASTER Then
                 ConfiguringHost = False
                 MasterCallBack.Invoke("Configure Host", True)
             End If
@@ -768,8 +818,8 @@ Public Class BaseStation
             ' ConfigureMaster does not check ConfiguringHost, so a second call restarts the
             ' sequence at "90" with the new values.
             MacroInst.OpRef = "90"
-            MacroInst.OpCode = Op_Codes.GET_STATUS_REQ
-            MacroInst.PayloadCmd = Parameters_Attributes.NULL
+            MacroInst.OpCode = Op_Codes.CMD_LOCALE
+            MacroInst.PayloadCmd = Parameters_Attributes.NONE
             MacroInst.Payload = ""
             MacroInst.ToNode = "0000"
             'Start the configuration process
@@ -818,9 +868,9 @@ Public Class BaseStation
                         ByVal CallBack As MacroCallback)
         'Assemble the instruction to send to the base station to bind a new node.
         MacroInst.OpRef = "B1"
-        MacroInst.OpCode = Op_Codes.BIND_REQ
+        MacroInst.OpCode = Op_Codes.CMD_BIND
         MacroInst.ToNode = NeighborId
-        MacroInst.PayloadCmd = Parameters_Attributes.NULL
+        MacroInst.PayloadCmd = Parameters_Attributes.NONE
         'Store the id of the new node to bind.
         BindingNodeID = NewNodeId
         ' The payload is the ESN, the new id and "01" joined with no separators. Example: ESN
@@ -841,7 +891,7 @@ Public Class BaseStation
         Try
             ' Only BIND_REQ with OpRef "B1" completes the bind. Other responses while Binding is
             ' set are ignored here.
-            If resp.OpCode = Op_Codes.BIND_REQ And resp.OpRef = "B1" Then
+            If resp.OpCode = Op_Codes.CMD_BIND And resp.OpRef = "B1" Then
                 'Stop the timeout timer.
                 MasterTimeOutTimer.Enabled = False
                 Binding = False
@@ -889,7 +939,7 @@ Public Class BaseStation
             ConfigureBridge = True
             ConfigureBridgeInst.ToNode = nodeid
             ConfigureBridgeInst.OpRef = "80"
-            ConfigureBridgeInst.OpCode = Op_Codes.SET_PARAM_REQ
+            ConfigureBridgeInst.OpCode = Op_Codes.CMD_SET
             ConfigureBridgeInst.PayloadCmd = Parameters_Attributes.BRIDGE_ROUTER
             ConfigureBridgeInst.Payload = "00"
             Comm.SendMessage(ConfigureBridgeInst.GetASCIIStr)
@@ -913,13 +963,13 @@ Public Class BaseStation
             Case Parameters_Attributes.BRIDGE_ROUTER
                 'Configure bridge
                 ConfigureBridgeInst.OpRef = "80"
-                ConfigureBridgeInst.OpCode = Op_Codes.SET_PARAM_REQ
+                ConfigureBridgeInst.OpCode = Op_Codes.CMD_SET
                 ConfigureBridgeInst.PayloadCmd = Parameters_Attributes.ENABLED
                 ConfigureBridgeInst.Payload = "01"
             Case Parameters_Attributes.ENABLED
                 'Save to flash.
                 ConfigureBridgeInst.OpRef = "80"
-                ConfigureBridgeInst.OpCode = Op_Codes.SET_PARAM_REQ
+                ConfigureBridgeInst.OpCode = Op_Codes.CMD_SET
                 ConfigureBridgeInst.PayloadCmd = Parameters_Attributes.SAVE_TO_FLASH
                 ConfigureBridgeInst.Payload = "01"
             Case Parameters_Attributes.SAVE_TO_FLASH
@@ -991,13 +1041,13 @@ Public Class BaseStation
 
                 'Configure the base stations
                 'sleep interval.
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
+                MacroInst.OpCode = Op_Codes.CMD_SET
                 ' There are three steps, each addressed to this station's NodeId: STATUS "0000"
                 ' with OpRef "A1", then the sync interval, then the rest interval.
                 MacroInst.OpRef = "A1"
                 'This command is used to ask the base to respond when the node enters the sleep mode.
                 MacroInst.Payload = "0000"
-                MacroInst.PayloadCmd = Parameters_Attributes.STATUS
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL
                 MacroInst.ToNode = NodeId
                 DutyCycleBaseStation = True
                 'Start the time out for responses after sending
@@ -1024,29 +1074,29 @@ Public Class BaseStation
         'Check the base stations will enter TXremote,sleep,NoSleep,TX local modes
         Try
             'This is the response from the get status type request
-            If resp.PayloadCmd = Parameters_Attributes.STATUS And resp.OpRef = "A1" Then
+            If resp.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL And resp.OpRef = "A1" Then
 
                 DutyCycleTimeOutTimer.Enabled = False
                 'set the sync interval for the base station
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
+                MacroInst.OpCode = Op_Codes.CMD_SET
                 MacroInst.OpRef = "80"
                 'This command is used to ask the base to respond when the node enters the sleep mode.
                 MacroInst.Payload = DutyCycleBaseStationSyncInterval
-                MacroInst.PayloadCmd = Parameters_Attributes.BASE_STATION_SYNC_INT
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_M_SYNC
                 MacroInst.ToNode = NodeId
                 DutyCycleBaseStation = True
                 'Start the time out for responses after sending
                 DutyCycleTimeOutTimer.Interval = 5000
                 DutyCycleTimeOutTimer.Enabled = True
                 Comm.SendMessage(MacroInst.GetASCIIStr)
-            ElseIf resp.PayloadCmd = Parameters_Attributes.BASE_STATION_SYNC_INT Then
+            ElseIf resp.PayloadCmd = Parameters_Attributes.PAR_CYC_M_SYNC Then
                 DutyCycleTimeOutTimer.Enabled = False
                 'set the rest interval for the base station
-                MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
+                MacroInst.OpCode = Op_Codes.CMD_SET
                 MacroInst.OpRef = "80"
                 'This command is used to ask the base to respond when the node enters the sleep mode.
                 MacroInst.Payload = DutyCycleBaseStationRestInterval
-                MacroInst.PayloadCmd = Parameters_Attributes.BASE_STATION_REST_INT
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_M_REST
                 MacroInst.ToNode = NodeId
                 DutyCycleTimeOutTimer.Interval = 5000
                 DutyCycleTimeOutTimer.Enabled = True
@@ -1085,9 +1135,9 @@ Public Class BaseStation
 
                 ' The first step is a FIND_NEIGHBOR status read with OpRef "93". Its reply carries
                 ' the current status that step "94" rewrites.
-                MacroInst.OpCode = Op_Codes.FIND_NEIGHBOR
+                MacroInst.OpCode = Op_Codes.CMD_GET
                 MacroInst.OpRef = "93"
-                MacroInst.PayloadCmd = Parameters_Attributes.STATUS
+                MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL
                 MacroInst.Payload = ""
                 MacroInst.ToNode = DutyCycleNodeId
                 DutyCycleFieldNode = True
@@ -1116,36 +1166,36 @@ Public Class BaseStation
             'Check the base stations will enter TXremote,sleep,NoSleep,TX local modes
             If DutyCycleFieldNode = True Then
                 'This is the response from the get status type request
-                If resp.PayloadCmd = Parameters_Attributes.STATUS And resp.OpRef = "93" Then
+                If resp.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL And resp.OpRef = "93" Then
                     ' Keeps characters 2 and 3 of the node's current status and zeroes the first
                     ' byte. Example: status "0207" becomes "0007".
                     MacroInst.Payload = "00" + resp.Payload.Substring(2, 2)
-                    MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
+                    MacroInst.OpCode = Op_Codes.CMD_SET
                     MacroInst.OpRef = "94"
-                    MacroInst.PayloadCmd = Parameters_Attributes.STATUS
+                    MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL
                     MacroInst.ToNode = DutyCycleNodeId
                     ' The interval is not set here. It is still the 5000 set when the sequence
                     ' started.
                     DutyCycleTimeOutTimer.Enabled = True
                     Comm.SendMessage(MacroInst.GetASCIIStr)
-                ElseIf resp.PayloadCmd = Parameters_Attributes.STATUS And resp.OpRef = "94" Then
+                ElseIf resp.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL And resp.OpRef = "94" Then
 
                     DutyCycleTimeOutTimer.Enabled = False
                     'This command is used to ask the base to respond when the node enters the sleep mode.
-                    MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
+                    MacroInst.OpCode = Op_Codes.CMD_SET
                     MacroInst.OpRef = "95"
                     MacroInst.Payload = DutyCycleFieldnodeSleepInterval
-                    MacroInst.PayloadCmd = Parameters_Attributes.RESET_MODE
+                    MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_SLEEP
                     MacroInst.ToNode = DutyCycleNodeId
                     DutyCycleTimeOutTimer.Enabled = True
                     Comm.SendMessage(MacroInst.GetASCIIStr)
 
-                ElseIf resp.PayloadCmd = Parameters_Attributes.RESET_MODE Then
+                ElseIf resp.PayloadCmd = Parameters_Attributes.PAR_CYC_SLEEP Then
                     'This command is used to ask the node to ignore the base station when the node wakes form sleep.
                     DutyCycleTimeOutTimer.Enabled = False
-                    MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
+                    MacroInst.OpCode = Op_Codes.CMD_SET
                     MacroInst.OpRef = "96"
-                    MacroInst.PayloadCmd = Parameters_Attributes.STATUS
+                    MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL
                     MacroInst.ToNode = DutyCycleNodeId
                     ' The level payload is "01" followed by the level minus one. DeepSleep 1 gives
                     ' "0100" and TransmitOnly 4 gives "0103". A level outside 1 to 4 leaves
@@ -1183,16 +1233,16 @@ Public Class BaseStation
     ''' cycle, and StopSleepCycle sends "0000".
     ''' </summary>
     Public Sub StartSleepCycle()
-        MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-        MacroInst.PayloadCmd = Parameters_Attributes.STATUS
+        MacroInst.OpCode = Op_Codes.CMD_SET
+        MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL
         MacroInst.Payload = "0200"
         MacroInst.ToNode = NodeId
         Comm.SendMessage(MacroInst.GetASCIIStr)
     End Sub
 
     Public Sub StopSleepCycle()
-        MacroInst.OpCode = Op_Codes.SET_PARAM_REQ
-        MacroInst.PayloadCmd = Parameters_Attributes.STATUS
+        MacroInst.OpCode = Op_Codes.CMD_SET
+        MacroInst.PayloadCmd = Parameters_Attributes.PAR_CYC_CTRL
         MacroInst.Payload = "0000"
         MacroInst.ToNode = NodeId
         Comm.SendMessage(MacroInst.GetASCIIStr)
@@ -1211,10 +1261,10 @@ Public Class BaseStation
                 If AnaOrDig = "dig" Then
                     If InorOut = "out" Then
                         If HighorLow = "high" Then
-                            MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                            MacroInst.OpCode = Op_Codes.CMD_IO
                             MacroInst.ToNode = NodeId
                             MacroInst.OpRef = "90"
-                            MacroInst.PayloadCmd = Parameters_Attributes.PARENT_NODE_ID
+                            MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
                             ' The payload is "0", the pin in decimal, and a mode code: "01" output
                             ' high, "00" output low, "02" input, "04" analog, then "00". Example:
                             ' pin 3 output high gives "030100". Pin 12 gives "0120100", one
@@ -1226,10 +1276,10 @@ Public Class BaseStation
                             GeneralIOTimeOutTimer.Enabled = True
                         End If
                         If HighorLow = "low" Then
-                            MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                            MacroInst.OpCode = Op_Codes.CMD_IO
                             MacroInst.ToNode = NodeId
                             MacroInst.OpRef = "90"
-                            MacroInst.PayloadCmd = Parameters_Attributes.PARENT_NODE_ID
+                            MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
                             MacroInst.Payload = "0" & Pin & "0000"
                             GeneralIO = True
                             Comm.SendMessage(MacroInst.GetASCIIStr)
@@ -1238,10 +1288,10 @@ Public Class BaseStation
                         End If
                     End If
                     If InorOut = "in" Then
-                        MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                        MacroInst.OpCode = Op_Codes.CMD_IO
                         MacroInst.ToNode = NodeId
                         MacroInst.OpRef = "90"
-                        MacroInst.PayloadCmd = Parameters_Attributes.PARENT_NODE_ID
+                        MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
                         MacroInst.Payload = "0" & Pin & "0200"
                         GeneralIO = True
                         Comm.SendMessage(MacroInst.GetASCIIStr)
@@ -1250,10 +1300,10 @@ Public Class BaseStation
                     End If
                 End If
                 If AnaOrDig = "ana" Then
-                    MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                    MacroInst.OpCode = Op_Codes.CMD_IO
                     MacroInst.ToNode = NodeId
                     MacroInst.OpRef = "90"
-                    MacroInst.PayloadCmd = Parameters_Attributes.PARENT_NODE_ID
+                    MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
                     MacroInst.Payload = "0" & Pin & "0400"
                     GeneralIO = True
                     Comm.SendMessage(MacroInst.GetASCIIStr)
@@ -1282,10 +1332,10 @@ Public Class BaseStation
         If Not ReadingIO Then
             ReadIOCallback = Callback
             If AnaOrDig = "ana" Then
-                MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                MacroInst.OpCode = Op_Codes.CMD_IO
                 MacroInst.ToNode = NodeID
                 MacroInst.OpRef = "87"
-                MacroInst.PayloadCmd = Parameters_Attributes.ANALOG_INPUT
+                MacroInst.PayloadCmd = IO_SubCommands.IO_ADC
                 ' The first character selects the read, "2" for analog and "0" for digital. It is
                 ' followed by the pin string and "0000".
                 MacroInst.Payload = "2" + Pin + "0000"
@@ -1296,10 +1346,10 @@ Public Class BaseStation
                 GeneralIOTimeOutTimer.Interval = 2000
                 GeneralIOTimeOutTimer.Enabled = True
             Else
-                MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                MacroInst.OpCode = Op_Codes.CMD_IO
                 MacroInst.ToNode = NodeID
                 MacroInst.OpRef = "87"
-                MacroInst.PayloadCmd = Parameters_Attributes.NULL
+                MacroInst.PayloadCmd = Parameters_Attributes.NONE
                 MacroInst.Payload = "0" + Pin + "0000"
                 ReadingIO = True
                 Comm.SendMessage(MacroInst.GetASCIIStr)
@@ -1310,7 +1360,7 @@ Public Class BaseStation
     End Sub
 
     Public Sub ReadIOCont(ByVal resp As ProtocolPackets.Response)
-        If resp.OpCode = Op_Codes.EDGE_DETECT_REQ And MacroInst.OpRef = "87" Then
+        If resp.OpCode = Op_Codes.CMD_IO And MacroInst.OpRef = "87" Then
             GeneralIOTimeOutTimer.Enabled = False
             ReadingIO = False
             ' A first character that is not numeric makes CDbl throw, which ends in the message
@@ -1407,17 +1457,17 @@ Public Class BaseStation
                 If Edge = RisingFalling.RisingEdge Then
                     ' Any Edge value other than RisingEdge, including undefined byte values, sends
                     ' the falling payload "000000".
-                    MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                    MacroInst.OpCode = Op_Codes.CMD_IO
                     MacroInst.OpRef = "A5"
                     MacroInst.Payload = "010000"
-                    MacroInst.PayloadCmd = Parameters_Attributes.EDGE_DETECTION
+                    MacroInst.PayloadCmd = IO_SubCommands.IO_NOT_START
                     MacroInst.ToNode = NodeId
                     Comm.SendMessage(MacroInst.GetASCIIStr)
                 Else
-                    MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                    MacroInst.OpCode = Op_Codes.CMD_IO
                     MacroInst.OpRef = "A5"
                     MacroInst.Payload = "000000"
-                    MacroInst.PayloadCmd = Parameters_Attributes.EDGE_DETECTION
+                    MacroInst.PayloadCmd = IO_SubCommands.IO_NOT_START
                     MacroInst.ToNode = NodeId
                     Comm.SendMessage(MacroInst.GetASCIIStr)
 
@@ -1444,10 +1494,10 @@ Public Class BaseStation
     Public Sub StopEdgeDetect(ByVal NodeId As String, ByVal callback As MacroCallback)
         Try
             If EdgeDetect = False Then
-                MacroInst.OpCode = Op_Codes.EDGE_DETECT_REQ
+                MacroInst.OpCode = Op_Codes.CMD_IO
                 MacroInst.OpRef = "A5"
                 MacroInst.Payload = "000001"
-                MacroInst.PayloadCmd = Parameters_Attributes.EDGE_DETECTION_OFF
+                MacroInst.PayloadCmd = IO_SubCommands.IO_STOP
                 MacroInst.ToNode = NodeId
                 Comm.SendMessage(MacroInst.GetASCIIStr)
                 EdgeDetect = True
@@ -1475,7 +1525,7 @@ Public Class BaseStation
 
         ' Start and stop both use OpRef "A5" with EDGE_DETECT_REQ, so the same reply completes
         ' either one.
-        If (resp.OpRef = "A5") And (resp.OpCode = Op_Codes.EDGE_DETECT_REQ) Then
+        If (resp.OpRef = "A5") And (resp.OpCode = Op_Codes.CMD_IO) Then
             EdgeDetectTimeOutTimer.Enabled = False
             EdgeDetect = False
             EdgeDetectCallback.Invoke("Edge Detect", True)

@@ -1,0 +1,107 @@
+Imports System.IO
+Imports System.IO.Ports
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports System.Threading
+Imports ProtocolPackets
+
+''' <summary>
+''' A stubs/serial pty pair linked as COM&lt;n&gt; in the working folder, with its device end open.
+''' Mono never raises DataReceived, so Answer calls the framer's receive handler itself.
+''' </summary>
+Public NotInheritable Class SerialDevice
+    Implements IDisposable
+
+    Public ReadOnly Device As SerialPort
+    Private ReadOnly SocatPid As Integer
+    Private ReadOnly Link As String
+
+    Public Sub New(ByVal Port As Integer)
+        Dim Dir As String = Directory.GetCurrentDirectory()
+        Dim Root As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not File.Exists(Path.Combine(Root, "stubs/serial/start.sh"))
+            Root = Path.GetDirectoryName(Root.TrimEnd("/"c))
+        End While
+        Dim Start As New ProcessStartInfo("bash", """" & Path.Combine(Root, "stubs/serial/start.sh") & """ " & Port & " """ & Dir & """")
+        Start.RedirectStandardOutput = True
+        Start.UseShellExecute = False
+        Using P As Process = Process.Start(Start)
+            Dim Output As String = P.StandardOutput.ReadToEnd()
+            P.WaitForExit()
+            SocatPid = Integer.Parse(Regex.Match(Output, "socat pid: (\d+)").Groups(1).Value)
+        End Using
+        Link = Path.Combine(Dir, "COM" & Port)
+        Device = New SerialPort(Link & ".device", 19200)
+        Device.ReadTimeout = 3000
+        Device.Open()
+    End Sub
+
+    ''' <summary>Reads one frame (00, length, …, 04) that the program sent, as hex.</summary>
+    Public Function ReadFrame() As String
+        Dim Head As Byte() = Read(2)
+        Dim Rest As Byte() = Read(Head(1) + 1)
+        Return BitConverter.ToString(Head).Replace("-", "") & BitConverter.ToString(Rest).Replace("-", "")
+    End Function
+
+    Private Function Read(ByVal Count As Integer) As Byte()
+        Dim Buffer(Count - 1) As Byte
+        Dim Got As Integer = 0
+        While Got < Count
+            Got += Device.Read(Buffer, Got, Count - Got)
+        End While
+        Return Buffer
+    End Function
+
+    ''' <summary>Writes the hex bytes on the device end and runs the framer's receive handler on them.</summary>
+    Public Sub Answer(ByVal Framer As SerialPacket, ByVal Hex As String)
+        Dim Bytes(Hex.Length \ 2 - 1) As Byte
+        For i As Integer = 0 To Bytes.Length - 1
+            Bytes(i) = Convert.ToByte(Hex.Substring(i * 2, 2), 16)
+        Next
+        Device.Write(Bytes, 0, Bytes.Length)
+        Deliver(Framer, Bytes.Length)
+    End Sub
+
+    ''' <summary>Waits until the framer's port holds Count bytes, then runs its receive handler.</summary>
+    Public Shared Sub Deliver(ByVal Framer As SerialPacket, ByVal Count As Integer)
+        Dim Port As SerialPort = CType(GetType(SerialPacket).GetField("m_SerialPort", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Framer), SerialPort)
+        Dim i As Integer = 0
+        While i < 300 AndAlso Port.BytesToRead < Count
+            Thread.Sleep(10)
+            i += 1
+        End While
+        Framer.GetType().GetMethod("RecieveBufferEvent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Framer, New Object() {Port, Nothing})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Device.Close()
+        Try
+            Process.GetProcessById(SocatPid).Kill()
+        Catch ex As ArgumentException
+        End Try
+        File.Delete(Link)
+        File.Delete(Link & ".device")
+    End Sub
+End Class
+
+''' <summary>Records macro callbacks and waits for them.</summary>
+Public Class Callbacks
+    Public ReadOnly Calls As New List(Of String)
+
+    Public Sub Record(ByVal MacroDesc As String, ByVal Is_Successful As Boolean)
+        SyncLock Calls
+            Calls.Add(MacroDesc & ":" & Is_Successful)
+        End SyncLock
+    End Sub
+
+    Public Function WaitFor(ByVal Count As Integer) As List(Of String)
+        Dim i As Integer = 0
+        While i < 1000 AndAlso Calls.Count < Count
+            Thread.Sleep(10)
+            i += 1
+        End While
+        SyncLock Calls
+            Return New List(Of String)(Calls)
+        End SyncLock
+    End Function
+End Class
