@@ -48,16 +48,16 @@ Public Class BridgeFrm
         ConfgHost = False
         BindDataNode = False
         BindSensorNode = False
-        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Configuration_Instruction)
-        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Host_Configuration_Request)
-        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Reset_Command)
+        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.CMD_SET)
+        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.CMD_GET)
+        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.CMD_RESET)
         Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Boot_Instruction)
         Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Download_Instruction)
         Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Sleep_Instruction)
-        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Diagnostic_Request)
-        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Input_Output_Instruction)
-        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Bind_Data_Instruction)
-        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Bind_Sensor_Instruction)
+        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.CMD_LOCALE)
+        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.CMD_IO)
+        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.CMD_BIND)
+        Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.CMD_SENS)
         Combo_InstOpCode.Items.Add(ProtocolPackets.Op_Codes.Read_Current_Status_Instruction)
 
     End Sub
@@ -83,17 +83,17 @@ Public Class BridgeFrm
     Private Sub AddParametersAttributes(ByVal Opcode As ProtocolPackets.Op_Codes)
         Combo_InstParaAttr.Items.Clear()
         Select Case Opcode
-            Case ProtocolPackets.Op_Codes.Configuration_Instruction
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NodeId)
+            Case ProtocolPackets.Op_Codes.CMD_SET
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_LH)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.DestinationAddress)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.EncryptionKey)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_ENCR_K)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.LinkRate)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.APM)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.FEC)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.BandType)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.StayAwakeBand)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NetworkAddress)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.MaxRetries)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_NID)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_RETRY)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.MaxCTS)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.AdaptiveSwitchTo9600)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ConfigByte)
@@ -105,7 +105,7 @@ Public Class BridgeFrm
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.StayAwakeMode)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.WakeInterval)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ScanGap)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.SleepInterval)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_CYC_SLEEP)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.SecurityEnabled)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.DestinationESN)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ActiveScan)
@@ -114,20 +114,20 @@ Public Class BridgeFrm
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.Frequency)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NumSweeps)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.Antenna)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ModuleESN)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ATTR_ESN)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ModuleHardware)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ModuleSoftware)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.HostHardware)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.HostSoftware)
-            Case ProtocolPackets.Op_Codes.Host_Configuration_Request
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NodeId)
+            Case ProtocolPackets.Op_Codes.CMD_GET
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_LH)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.LinkRate)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.APM)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.FEC)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.BandType)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.StayAwakeBand)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NetworkAddress)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.MaxRetries)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_NID)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.PAR_RETRY)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.MaxCTS)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.AdaptiveSwitchTo9600)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ConfigByte)
@@ -139,13 +139,13 @@ Public Class BridgeFrm
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ActiveScan)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NumSweeps)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.Antenna)
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ModuleESN)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ATTR_ESN)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ModuleHardware)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.ModuleSoftware)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.HostSoftware)
             ' IO sub-commands share the parameter combo and go out in the same PayloadCmd byte as
             ' parameter attributes.
-            Case ProtocolPackets.Op_Codes.Input_Output_Instruction
+            Case ProtocolPackets.Op_Codes.CMD_IO
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.IO_SubCommands.Write_OutputDiscrete_High)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.IO_SubCommands.Write_OutputDiscrete_Low)
                 Combo_InstParaAttr.Items.Add(ProtocolPackets.IO_SubCommands.Write_OutputDiscrete_Toggle)
@@ -165,7 +165,7 @@ Public Class BridgeFrm
             ' Opcodes without parameters get the single NoParameterAttribute entry, so the list is
             ' never empty and index 0 is always valid.
             Case Else
-                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NoParameterAttribute)
+                Combo_InstParaAttr.Items.Add(ProtocolPackets.Parameters_Attributes.NONE)
         End Select
         ' Items.Clear leaves SelectedIndex at -1, so setting 0 always raises SelectedIndexChanged,
         ' and Inst_ParaAttr then loads the first entry into Inst.PayloadCmd. After every opcode
@@ -222,8 +222,8 @@ Public Class BridgeFrm
     ''' UpdateResponseControls, which fills in Node ID and ESN.
     ''' </summary>
     Private Sub StartupRoutine()
-        AutoInst.OpCode = ProtocolPackets.Op_Codes.Diagnostic_Request
-        AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.NoParameterAttribute
+        AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_LOCALE
+        AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.NONE
         AutoInst.Payload = ""
         AutoInst.OpRef = "81"
         AutoInst.ToNode = "0000"
@@ -424,7 +424,7 @@ Public Class BridgeFrm
 
             ' Success, Success_With_Change and Error_Deferred are shown as plain responses; any
             ' other return code is shown as an error code.
-            If Resp.returnCode <> ProtocolPackets.return_Codes.Success And Resp.returnCode <> ProtocolPackets.return_Codes.Success_With_Change And Resp.returnCode <> ProtocolPackets.return_Codes.Error_Deferred Then
+            If Resp.returnCode <> ProtocolPackets.return_Codes.RC_OK And Resp.returnCode <> ProtocolPackets.return_Codes.RC_OKRET And Resp.returnCode <> ProtocolPackets.return_Codes.Error_Deferred Then
                 UpdateControls("New Response (" & Resp.OpCode.ToString & ") Message, error code (" & Resp.returnCode.ToString & ")")
             Else
                 UpdateControls("New Response (" & Resp.OpCode.ToString & ") Message.")
@@ -432,7 +432,7 @@ Public Class BridgeFrm
 
             ' The reply to the diagnostic request, including the one sent at port open, supplies
             ' the node's address in FrmNode and its ESN in the payload.
-            If Resp.OpCode = ProtocolPackets.Op_Codes.Diagnostic_Request Then
+            If Resp.OpCode = ProtocolPackets.Op_Codes.CMD_LOCALE Then
                 Node.NodeId = Resp.FrmNode
                 Txt_CurrentNodeID.Text = Node.NodeId
                 ' The ESN is the first 8 payload characters taken as four 2-character pairs in
@@ -445,7 +445,7 @@ Public Class BridgeFrm
 
             ' A Host_Configuration_Request for NodeId carries the id in the payload rather than in
             ' FrmNode.
-            If (Resp.PayloadCmd = ProtocolPackets.Parameters_Attributes.NodeId) And (Resp.OpCode = Op_Codes.Host_Configuration_Request) Then
+            If (Resp.PayloadCmd = ProtocolPackets.Parameters_Attributes.PAR_LH) And (Resp.OpCode = Op_Codes.CMD_GET) Then
                 Node.NodeId = Resp.Payload
                 Txt_CurrentNodeID.Text = Node.NodeId
                 Me.Text = "Node Id: " & Node.NodeId

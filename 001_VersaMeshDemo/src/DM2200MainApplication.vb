@@ -146,6 +146,30 @@ Partial Public Class DM2200MainApplication
         MessageBox.Show("Port Lost: " & port.CommPort)
     End Sub
 
+    Private Sub Mnu_AutoOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' The checked item shows whether port detection is on.
+        If Not Mnu_AutoOn.Checked Then
+            AddHandler USBNotifier.NewPort, AddressOf NewPortAdded
+            AddHandler USBNotifier.LostPort, AddressOf NewPortLost
+            Mnu_AutoOn.Checked = True
+            Mnu_AutoOff.Checked = False
+        End If
+    End Sub
+
+    Private Sub Mnu_AutoOff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If Mnu_AutoOn.Checked Then
+            ' Removing the last handler releases the notifier's connection point, which Mono
+            ' refuses for a managed object; the handlers are gone by then.
+            Try
+                RemoveHandler USBNotifier.NewPort, AddressOf NewPortAdded
+                RemoveHandler USBNotifier.LostPort, AddressOf NewPortLost
+            Catch
+            End Try
+            Mnu_AutoOn.Checked = False
+            Mnu_AutoOff.Checked = True
+        End If
+    End Sub
+
     Private Sub Mnu_Manual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Manual.Click
         Dim Dev As New USB_SiLabs.USB_DataClass
         Dim returnvalue As Byte
@@ -264,5 +288,9 @@ Partial Public Class DM2200MainApplication
         End If
     End Sub
 
+    Private Sub MainApplication_UnLoad(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+        ' Closing the main window closes the log file, as Close Log does.
+        Mnu_CloseLog_Click(sender, e)
+    End Sub
 
 End Class

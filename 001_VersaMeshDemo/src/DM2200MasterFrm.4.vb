@@ -18,16 +18,16 @@ Partial Public Class DM2200MasterFrm
         UpdateESNTable = False
         MsgStCounts = 0
         Txt_PulseMode.Text = "Counter Reset"
-        Edge = RisingFalling.Rising
+        Edge = RisingFalling.RisingEdge
 
-        Combo_InstOpCode.Items.Add(Op_Codes.Configuration)
-        Combo_InstOpCode.Items.Add(Op_Codes.Acquisition)
+        Combo_InstOpCode.Items.Add(Op_Codes.CMD_SET)
+        Combo_InstOpCode.Items.Add(Op_Codes.CMD_GET)
         Combo_InstOpCode.Items.Add(Op_Codes.Calibration)
         Combo_InstOpCode.Items.Add(Op_Codes.Manufacturing)
         Combo_InstOpCode.Items.Add(Op_Codes.Maintenance)
         Combo_InstOpCode.Items.Add(Op_Codes.TimeSync)
-        Combo_InstOpCode.Items.Add(Op_Codes.ResetTo)
-        Combo_InstOpCode.Items.Add(Op_Codes.IOControl)
+        Combo_InstOpCode.Items.Add(Op_Codes.CMD_RESET)
+        Combo_InstOpCode.Items.Add(Op_Codes.CMD_IO)
         Combo_InstOpCode.Items.Add(Op_Codes.DataLogger)
         Combo_InstOpCode.Items.Add(Op_Codes.OTAP)
         Combo_InstOpCode.Items.Add(Op_Codes.Security)
@@ -126,7 +126,7 @@ Partial Public Class DM2200MasterFrm
     Private Sub AddParametersAttributes(ByVal TheOpcode As Op_Codes)
         Combo_InstParaAttr.Items.Clear()
         Select Case TheOpcode
-            Case Op_Codes.Configuration
+            Case Op_Codes.CMD_SET
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.InputConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.OutputConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.DataLoggerConfiguration)
@@ -139,7 +139,7 @@ Partial Public Class DM2200MasterFrm
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.OutputValueConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.UserConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.Snapshot)
-                Combo_InstParaAttr.Items.Add(Parameters_Attributes.NodeID)
+                Combo_InstParaAttr.Items.Add(Parameters_Attributes.PAR_LH)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.TypeIdConfig)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.NodeInfo)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.NumberOfEventSamples)
@@ -156,13 +156,13 @@ Partial Public Class DM2200MasterFrm
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.Transport)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.ChannelNumber)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.NetworkTimeout)
-                Combo_InstParaAttr.Items.Add(Parameters_Attributes.MaxMessageRetries)
+                Combo_InstParaAttr.Items.Add(Parameters_Attributes.PAR_RETRY)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.EepromIntervalConfig)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.DownsampleConfig)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.BatteryConfig)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.SensorConfig)
-                Combo_InstParaAttr.Items.Add(Parameters_Attributes.RadioPowerConfig)
-            Case Op_Codes.Acquisition
+                Combo_InstParaAttr.Items.Add(Parameters_Attributes.PAR_RFPWR)
+            Case Op_Codes.CMD_GET
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.InputConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.CommunicationConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.HostRadioConfiguration)
@@ -173,7 +173,7 @@ Partial Public Class DM2200MasterFrm
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.OutputValueConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.UserConfiguration)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.Snapshot)
-                Combo_InstParaAttr.Items.Add(Parameters_Attributes.NodeID)
+                Combo_InstParaAttr.Items.Add(Parameters_Attributes.PAR_LH)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.TypeIdConfig)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.NodeInfo)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.NumberOfEvents)
@@ -182,13 +182,13 @@ Partial Public Class DM2200MasterFrm
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.EnableRadioTimeSync)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.ChannelNumber)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.NetworkTimeout)
-                Combo_InstParaAttr.Items.Add(Parameters_Attributes.MaxMessageRetries)
+                Combo_InstParaAttr.Items.Add(Parameters_Attributes.PAR_RETRY)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.EepromIntervalConfig)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.DownsampleConfig)
                 Combo_InstParaAttr.Items.Add(Parameters_Attributes.BatteryConfig)
-                Combo_InstParaAttr.Items.Add(Parameters_Attributes.RadioPowerConfig)
+                Combo_InstParaAttr.Items.Add(Parameters_Attributes.PAR_RFPWR)
 
-            Case Op_Codes.IOControl
+            Case Op_Codes.CMD_IO
                 ' IOControl lists IO_SubCommands instead of Parameters_Attributes. Both are stored
                 ' the same way, as the byte value of the selected item.
                 Combo_InstParaAttr.Items.Add(IO_SubCommands.Input_Max_Value)
@@ -212,7 +212,7 @@ Partial Public Class DM2200MasterFrm
 
                 ' Opcodes with no listed parameters still get Empty, so a PayloadCmd is always
                 ' set.
-                Combo_InstParaAttr.Items.Add(Parameters_Attributes.Empty)
+                Combo_InstParaAttr.Items.Add(Parameters_Attributes.NONE)
 
 
         End Select
@@ -505,12 +505,12 @@ Partial Public Class DM2200MasterFrm
                     UpdateWarningaArea("Polling", True)
                     ' A Send to "All " runs a PollAll with a fixed 2000 interval instead of one
                     ' direct message. The reference is not advanced on this path.
-                    BaseStation.StartPolling(PollingTypes.PollAll, Inst, "all", 2000, f)
+                    BaseStation.StartPolling(PollingTypes.SendtoAll, Inst, "all", 2000, f)
 
 
                 Else
 
-                    BaseStation.SendMessage(Inst)
+                    BaseStation.SendMessage(Inst.GetASCIIStr)
 
                     Dim tempOpRes As Short
 
@@ -563,10 +563,10 @@ Partial Public Class DM2200MasterFrm
                         If SendToAllNodes Then
 
                             UpdateWarningaArea("Polling", True)
-                            BaseStation.StartPolling(PollingTypes.PollAllCycling, Inst, "all", CInt(Txt_PollingInterval.Text), f)
+                            BaseStation.StartPolling(PollingTypes.PollAllUnits, Inst, "all", CInt(Txt_PollingInterval.Text), f)
                         Else
                             UpdateWarningaArea("Polling", True)
-                            BaseStation.StartPolling(PollingTypes.PollNode, Inst, Combo_InstNodeId.Text, CInt(Txt_PollingInterval.Text), f)
+                            BaseStation.StartPolling(PollingTypes.PollSingleUnit, Inst, Combo_InstNodeId.Text, CInt(Txt_PollingInterval.Text), f)
                         End If
                         ' The caption also serves as the polling state, "Stop" while polling.
                         Cmd_poll.Text = "Stop"

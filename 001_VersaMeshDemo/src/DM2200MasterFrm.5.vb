@@ -110,7 +110,7 @@ Partial Public Class DM2200MasterFrm
 
             ' ACK, rc_No_Data and response count as success. Any other return code is logged
             ' as an error.
-            If Resp.returnCode <> ProtocolPackets.return_Codes.ACK And Resp.returnCode <> ProtocolPackets.return_Codes.rc_No_Data And Resp.returnCode <> ProtocolPackets.return_Codes.response Then
+            If Resp.returnCode <> ProtocolPackets.return_Codes.ACK And Resp.returnCode <> ProtocolPackets.return_Codes.RC_OK And Resp.returnCode <> ProtocolPackets.return_Codes.RC_OKRET Then
                 UpdateControls("New Response (" & Resp.OpCode.ToString & ") Message, error code (" & Resp.returnCode.ToString & ")")
             Else
                 UpdateControls("New Response (" & Resp.OpCode.ToString & "," & Resp.PayloadCmd.ToString & "," & Resp.Payload & ")")
@@ -118,7 +118,7 @@ Partial Public Class DM2200MasterFrm
             End If
 
 
-            If Resp.OpCode = ProtocolPackets.Op_Codes.Query_ID Then
+            If Resp.OpCode = ProtocolPackets.Op_Codes.CMD_LOCALE Then
                 ' On a Query_ID reply, the node that answered becomes the current node.
                 BaseStation.NodeId = Resp.FrmNode
                 Txt_CurrentNodeId.Text = BaseStation.NodeId
@@ -130,13 +130,13 @@ Partial Public Class DM2200MasterFrm
             End If
 
 
-            If Resp.PayloadCmd = ProtocolPackets.Parameters_Attributes.Node_Id And Resp.OpCode = ProtocolPackets.Op_Codes.Read Then
+            If Resp.PayloadCmd = ProtocolPackets.Parameters_Attributes.PAR_LH And Resp.OpCode = ProtocolPackets.Op_Codes.CMD_GET Then
                 BaseStation.NodeId = Resp.Payload
                 Txt_CurrentNodeId.Text = BaseStation.NodeId
                 Me.Text = "Node Id: " & BaseStation.NodeId
             End If
 
-            If Resp.PayloadCmd = ProtocolPackets.Parameters_Attributes.Master_Node_ID Then
+            If Resp.PayloadCmd = ProtocolPackets.Parameters_Attributes.ATTR_MID Then
                 ' The title changes only when the reported master ID matches the current node
                 ' ID.
                 If BaseStation.NodeId = Resp.Payload Then
@@ -199,14 +199,14 @@ Partial Public Class DM2200MasterFrm
 
             Dim Inst As New ProtocolPackets.Instruction
 
-            If OutMsg.type = ProtocolPackets.OutputType.Status Then
+            If OutMsg.type = ProtocolPackets.OutputType.MSG_ST Then
                 MsgStCounts = 0
                 Try
 
-                    Inst.OpCode = ProtocolPackets.Op_Codes.Fill
+                    Inst.OpCode = ProtocolPackets.Op_Codes.CMD_SACK
                     Inst.OpRef = "80"
                     Inst.Payload = "00000000"
-                    Inst.PayloadCmd = ProtocolPackets.Parameters_Attributes.blank
+                    Inst.PayloadCmd = ProtocolPackets.Parameters_Attributes.NONE
                     ' The reply is addressed to the first 4 Status characters, which are the
                     ' reporting node.
                     Inst.ToNode = OutMsg.Status.Substring(0, 4)
@@ -261,25 +261,25 @@ Partial Public Class DM2200MasterFrm
         ' throws out of this method.
         Select Case OutMsg.type
 
-            Case ProtocolPackets.OutputType.Status
+            Case ProtocolPackets.OutputType.MSG_ST
 
                 UpdateControls("New Status report from (" & OutMsg.Status.Substring(0, 4) & ")")
 
                 NewBridgeHeartbeat(OutMsg, clockticks)
 
-            Case ProtocolPackets.OutputType.Data_Transfer_Status
+            Case ProtocolPackets.OutputType.MSG_DATAACK
 
                 UpdateControls("New Output(" & OutMsg.type.ToString & ") message ," & OutMsg.Status.Substring(0, 4))
 
-            Case ProtocolPackets.OutputType.Fill
+            Case ProtocolPackets.OutputType.MSG_DATA
 
                 UpdateControls("New Output(" & OutMsg.type.ToString & ") message ," & OutMsg.Status.Substring(0, 4))
 
-            Case ProtocolPackets.OutputType.Acknowledgement
+            Case ProtocolPackets.OutputType.MSG_TRACEACK
 
                 UpdateControls("New Output(" & OutMsg.type.ToString & ") message ," & OutMsg.Status.Substring(0, 4))
 
-            Case ProtocolPackets.OutputType.Bind_Request
+            Case ProtocolPackets.OutputType.MSG_BINDREQ
 
                 ' This is the same pair reversal, used only for the log line. NewBindRequest
                 ' stores the first 8 Status characters in their received order as the ESN.
@@ -287,20 +287,20 @@ Partial Public Class DM2200MasterFrm
 
                 NewBindRequest(OutMsg)
 
-            Case ProtocolPackets.OutputType.Sensor_Alarm
+            Case ProtocolPackets.OutputType.MSG_ALRM
 
                 ' Characters 8 to 15 are shown pair-reversed, followed by the first 4
                 ' characters. Status must be at least 16 characters long.
                 UpdateControls("Sensor Alarm:" & OutMsg.Status.Substring(14, 2) & OutMsg.Status.Substring(12, 2) & OutMsg.Status.Substring(10, 2) & OutMsg.Status.Substring(8, 2) & "-" & OutMsg.Status.Substring(0, 4))
 
 
-            Case ProtocolPackets.OutputType.Missing_Report
+            Case ProtocolPackets.OutputType.MSG_BR
 
                 UpdateControls("Missing Sensor Report")
 
                 NewBridgeHeartbeat(OutMsg, clockticks)
 
-            Case ProtocolPackets.OutputType.Field_Node_Data_Packet
+            Case ProtocolPackets.OutputType.MSG_IO
 
                 UpdateControls("New Field Node Data Packet")
 
@@ -639,10 +639,10 @@ Partial Public Class DM2200MasterFrm
 
         If Cmd_Port.Text = "Close" Then
 
-            AutoInst.OpCode = ProtocolPackets.Op_Codes.Load
+            AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_MASTER
             AutoInst.OpRef = "80"
             AutoInst.Payload = ""
-            AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.blank
+            AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.NONE
             AutoInst.ToNode = "0000"
 
             BaseStation.SendMessage(AutoInst.GetASCIIStr)

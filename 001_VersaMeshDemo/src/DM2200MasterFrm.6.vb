@@ -20,10 +20,10 @@ Partial Public Class DM2200MasterFrm
             If Cmd_Port.Text = "Close" Then
 
                 If Txt_PulseNodeId.Text <> "" Then
-                    AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                    AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                     AutoInst.OpRef = 80
                     AutoInst.Payload = "010101"
-                    AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.STOP
+                    AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_STOP
                     AutoInst.ToNode = Txt_PulseNodeId.Text
                     BaseStation.SendMessage(AutoInst.GetASCIIStr)
 
@@ -72,20 +72,20 @@ Partial Public Class DM2200MasterFrm
                 End If
 
                 Select Case NewCmd
-                    Case ProtocolPackets.Parameters_Attributes.IOCOMPAREREAD ' Read Counter Compare
+                    Case ProtocolPackets.IO_SubCommands.IO_CMP_GET ' Read Counter Compare
                         Try
                             Txt_IOReadCompare.Text = R.Payload
-                            AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                            AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                             AutoInst.OpRef = 80
                             AutoInst.Payload = "000000"
-                            AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.IOCREGREAD
+                            AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CNT_GET
                             AutoInst.ToNode = Txt_PulseNodeId.Text
                             BaseStation.SendMessage(AutoInst.GetASCIIStr)
                         Catch ex As Exception
                             MessageBox.Show(ex.ToString)
                         End Try
 
-                    Case ProtocolPackets.Parameters_Attributes.IOCREGREAD ' Read Counter
+                    Case ProtocolPackets.IO_SubCommands.IO_CNT_GET ' Read Counter
                         Txt_IOReadCounter.Text = R.Payload
                         IORefresh = False
 
@@ -110,12 +110,12 @@ Partial Public Class DM2200MasterFrm
                             ' Set before the first packet is sent, so the flag is already True
                             ' when the IOCREGSET reply comes back.
                             ConfigurePulseCounting = True
-                            AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                            AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                             ' Option Strict is Off, so the string "80" converts implicitly and
                             ' gives the same OpRef as the 80 used elsewhere.
                             AutoInst.OpRef = "80"
                             AutoInst.Payload = Txt_IOSetCompare.Text
-                            AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.IOCREGSET
+                            AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CMP_START
                             AutoInst.ToNode = Txt_PulseNodeId.Text
                             BaseStation.SendMessage(AutoInst.GetASCIIStr)
                         Catch ex As Exception
@@ -143,22 +143,22 @@ Partial Public Class DM2200MasterFrm
             If Cmd_Port.Text = "Close" Then
 
                 Select Case R.PayloadCmd
-                    Case ProtocolPackets.Parameters_Attributes.IOCREGSET
+                    Case ProtocolPackets.IO_SubCommands.IO_CMP_START
                         ' A failed IOCREGSET reply is reported as the comparator already being
                         ' active on the field node.
-                        If R.returnCode = ProtocolPackets.return_Codes.NOT_SUCCESSFUL Then
+                        If R.returnCode = ProtocolPackets.return_Codes.RC_ERES Then
                             MessageBox.Show("The field node already has the comparator active.")
                             ConfigurePulseCounting = False
                         Else
                             Try
-                                AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                                AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                                 AutoInst.OpRef = 80
                                 AutoInst.Payload = Txt_IOSetCounter.Text
                                 ' Only "Rising" sends IOREGSET. Any other text sends IOREGRESET,
                                 ' and its reply falls to Case Else below.
                                 If Txt_PulseRiseFall.Text = "Rising" Then
-                                    AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.IOREGSET
-                                Else : AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.IOREGRESET
+                                    AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CNT_START_RISING
+                                Else : AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CNT_START_FALLING
                                 End If
                                 AutoInst.ToNode = Txt_PulseNodeId.Text
                                 BaseStation.SendMessage(AutoInst.GetASCIIStr)
@@ -167,13 +167,13 @@ Partial Public Class DM2200MasterFrm
                             End Try
                         End If
 
-                    Case ProtocolPackets.Parameters_Attributes.IOREGSET
-                        If R.returnCode = ProtocolPackets.return_Codes.NOT_SUCCESSFUL Then
+                    Case ProtocolPackets.IO_SubCommands.IO_CNT_START_RISING
+                        If R.returnCode = ProtocolPackets.return_Codes.RC_ERES Then
                             MessageBox.Show("The field node already has the counter active.")
                             ConfigurePulseCounting = False
                         Else
                             Try
-                                AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                                AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                                 AutoInst.OpRef = 80
                                 ' The mode caption picks the edge-mode payload: Incr sends
                                 ' "000100", Decr sends "000200" and Reset sends "000300".
@@ -184,7 +184,7 @@ Partial Public Class DM2200MasterFrm
                                 ElseIf Txt_PulseMode.Text = "Counter Reset" Then
                                     AutoInst.Payload = "000300"
                                 End If
-                                AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.IOREGSETEDGEMODE
+                                AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_FLAGS_SET
                                 AutoInst.ToNode = Txt_PulseNodeId.Text
                                 BaseStation.SendMessage(AutoInst.GetASCIIStr)
                             Catch ex As Exception
@@ -192,18 +192,18 @@ Partial Public Class DM2200MasterFrm
                             End Try
                         End If
 
-                    Case ProtocolPackets.Parameters_Attributes.IOREGSETEDGEMODE
-                        If R.returnCode = ProtocolPackets.return_Codes.NOT_SUCCESSFUL Then
+                    Case ProtocolPackets.IO_SubCommands.IO_FLAGS_SET
+                        If R.returnCode = ProtocolPackets.return_Codes.RC_ERES Then
                             MessageBox.Show("The field node already has the counter active.")
                             ConfigurePulseCounting = False
                         Else
                             Try
-                                AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                                AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                                 AutoInst.OpRef = 80
                                 ' The CREG payload is sent as typed. Its length is not checked,
                                 ' unlike the compare and counter values.
                                 AutoInst.Payload = Txt_PulseCreg.Text
-                                AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.SETCREG
+                                AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CREG_SET
                                 AutoInst.ToNode = Txt_PulseNodeId.Text
                                 BaseStation.SendMessage(AutoInst.GetASCIIStr)
                             Catch ex As Exception
@@ -214,7 +214,7 @@ Partial Public Class DM2200MasterFrm
                     ' Any reply not matched above ends the chain, whether or not it succeeded.
                     ' Only a failure shows a message.
                     Case Else
-                        If R.returnCode = ProtocolPackets.return_Codes.NOT_SUCCESSFUL Then
+                        If R.returnCode = ProtocolPackets.return_Codes.RC_ERES Then
                             MessageBox.Show("Error with set CREG command.")
                         End If
                         ConfigurePulseCounting = False
@@ -247,10 +247,10 @@ Partial Public Class DM2200MasterFrm
                     Txt_IOReadCompare.Text = ""
                     Txt_IOReadCounter.Text = ""
                     Try
-                        AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                        AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                         AutoInst.OpRef = 80
                         AutoInst.Payload = "000000"
-                        AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.IOCOMPAREREAD
+                        AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CMP_GET
                         AutoInst.ToNode = Txt_PulseNodeId.Text
                         BaseStation.SendMessage(AutoInst.GetASCIIStr)
                     Catch ex As Exception
@@ -271,10 +271,10 @@ Partial Public Class DM2200MasterFrm
             If Cmd_Port.Text = "Close" Then
 
                 If Txt_EdgeNodeID.Text <> "" Then
-                    AutoInst.OpCode = ProtocolPackets.Op_Codes.DataExchange
+                    AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                     AutoInst.OpRef = 80
                     AutoInst.Payload = "000001"
-                    AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.STOP
+                    AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_STOP
                     AutoInst.ToNode = Txt_EdgeNodeID.Text
                     BaseStation.SendMessage(AutoInst.GetASCIIStr)
                 Else
@@ -341,10 +341,10 @@ Partial Public Class DM2200MasterFrm
     Private Sub Txt_IntAlarmRiseFall_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Txt_IntAlarmRiseFall.Click
         If Txt_IntAlarmRiseFall.Text = "Rising" Then
             Txt_IntAlarmRiseFall.Text = "Falling"
-            Edge = RisingFalling.Falling
+            Edge = RisingFalling.FallingEdge
         Else
             Txt_IntAlarmRiseFall.Text = "Rising"
-            Edge = RisingFalling.Rising
+            Edge = RisingFalling.RisingEdge
         End If
     End Sub
 
@@ -360,16 +360,16 @@ Partial Public Class DM2200MasterFrm
             If Cmd_Port.Text = "Close" Then
                 If Txt_ModeSleepLevel.Text = "Deep Sleep" Then
                     Txt_ModeSleepLevel.Text = "Light Sleep"
-                    FieldNodeSleepLevel = DutyCycleSleepLevels.Sleep2
+                    FieldNodeSleepLevel = DutyCycleSleepLevels.LightSleep
                 ElseIf Txt_ModeSleepLevel.Text = "Light Sleep" Then
                     Txt_ModeSleepLevel.Text = "Transmit"
-                    FieldNodeSleepLevel = DutyCycleSleepLevels.Sleep4
+                    FieldNodeSleepLevel = DutyCycleSleepLevels.TransmitOnly
                 ElseIf Txt_ModeSleepLevel.Text = "Transmit" Then
                     Txt_ModeSleepLevel.Text = "No Sleep"
-                    FieldNodeSleepLevel = DutyCycleSleepLevels.Sleep3
+                    FieldNodeSleepLevel = DutyCycleSleepLevels.NoSleep
                 ElseIf Txt_ModeSleepLevel.Text = "No Sleep" Then
                     Txt_ModeSleepLevel.Text = "Deep Sleep"
-                    FieldNodeSleepLevel = DutyCycleSleepLevels.Sleep1
+                    FieldNodeSleepLevel = DutyCycleSleepLevels.DeepSleep
                 End If
             Else : MessageBox.Show("Port not open.")
             End If
@@ -471,18 +471,18 @@ Partial Public Class DM2200MasterFrm
                     ' node to command mode.
                     If Cmd_DataMode.Text = "DataMode" Then
                         Cmd_DataMode.Text = "CmdMode"
-                        AutoInst.OpCode = ProtocolPackets.Op_Codes.SigLineState
+                        AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_SET
                         AutoInst.OpRef = "80"
                         AutoInst.Payload = "01" 'Cmd Mode
-                        AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.CmdDMode
+                        AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.PAR_CMD_MODE
                         AutoInst.ToNode = Txt_GenIONodeId.Text
                         BaseStation.SendMessage(AutoInst.GetASCIIStr)
                     Else
                         Cmd_DataMode.Text = "DataMode"
-                        AutoInst.OpCode = ProtocolPackets.Op_Codes.SigLineState
+                        AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_SET
                         AutoInst.OpRef = "80"
                         AutoInst.Payload = "00" 'Data Mode
-                        AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.CmdDMode
+                        AutoInst.PayloadCmd = ProtocolPackets.Parameters_Attributes.PAR_CMD_MODE
                         AutoInst.ToNode = Txt_GenIONodeId.Text
                         BaseStation.SendMessage(AutoInst.GetASCIIStr)
                     End If

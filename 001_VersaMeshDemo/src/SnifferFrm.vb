@@ -36,7 +36,7 @@ Public Class SnifferFrm
                     ' Empty or non-numeric port text makes CShort throw, which is caught and
                     ' shown.
                     Node.Comm.Open(CShort(Txt_PortNumber.Text), 9600, 8, System.IO.Ports.Parity.None, System.IO.Ports.StopBits.One)
-                    Node.Comm.AsciiorBinary = DataOptions.Binary
+                    Node.Comm.AsciiorBinary = DataOptions.HexDec
 
                 Catch ex As Exception
 

@@ -1,0 +1,9 @@
+#!/usr/bin/env bash
+# Builds the program if needed and starts it under Mono. The folder it is started from is where the
+# USB stand-in looks for COM<n> ports and where Mono opens them: put a stubs/serial device there first
+# (bash stubs/serial/start.sh 7) to try a node window on port 7.
+set -e
+here="$(cd "$(dirname "$0")" && pwd)"
+dotnet build "$here/VersaMeshDemo.slnx" -nologo -v q >/dev/null
+export MONO_IOMAP=all
+LD_PRELOAD="$(bash "$here/stubs/serial/start.sh" --lib)" exec mono "$here/001_VersaMeshDemo/src/bin/Debug/VersaMeshDemo.exe" "$@"
