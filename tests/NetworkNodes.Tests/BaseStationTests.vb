@@ -7,20 +7,12 @@ Imports Xunit
 <Collection("serial")>
 Public Class BaseStationTests
     Private Shared Function Frame(ByVal Body As String) As String
-        Return DataLinkNodeTests.Frame(Body)
+        Return SerialDevice.Frame(Body)
     End Function
 
     ''' <summary>Cuts a running time-out short instead of waiting for it.</summary>
     Private Shared Sub Shorten(ByVal Station As BaseStation, ByVal TimerName As String)
         CType(GetType(BaseStation).GetProperty(TimerName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Station), System.Timers.Timer).Interval = 50
-    End Sub
-
-    ''' <summary>Checks each instruction the station sends and answers it with the reply that follows it.</summary>
-    Private Shared Sub Converse(ByVal Device As SerialDevice, ByVal Station As BaseStation, ByVal ParamArray SentAndReplies As String())
-        For i As Integer = 0 To SentAndReplies.Length - 1 Step 2
-            Assert.Equal(SentAndReplies(i), Device.ReadFrame())
-            Device.Answer(Station.Comm, SentAndReplies(i + 1))
-        Next
     End Sub
 
     Private Shared Function OpenStation(ByVal Port As Integer) As BaseStation
@@ -36,7 +28,7 @@ Public Class BaseStationTests
             Dim Done As New Callbacks
             Try
                 Station.InitializeNode(AddressOf Done.Record)
-                Converse(Device, Station, Frame("0A810000"), Frame("0A8100000512345678"))
+                Device.Converse(Station.Comm, Frame("0A810000"), Frame("0A8100000512345678"))
                 Assert.Equal({"Initialize Node:True"}, Done.WaitFor(1))
                 Assert.Equal("0005", Station.NodeId)
                 Assert.Equal("12345678", Station.ESN)
@@ -58,7 +50,7 @@ Public Class BaseStationTests
             Dim Done As New Callbacks
             Try
                 Station.ConfigureMaster("0100", "0001", "0A0203", "01", "02", "0A", AddressOf Done.Record)
-                Converse(Device, Station,
+                Device.Converse(Station.Comm,
                     Frame("0A900000"), Frame("0A9000000112345678"),
                     Frame("0291000104" & "0100"), Frame("0291000001" & "04"),
                     Frame("0292000101" & "0001"), Frame("0292000001" & "01"),
@@ -72,7 +64,7 @@ Public Class BaseStationTests
 
                 ' A locale reply too short to hold an ESN fails the configuration.
                 Station.ConfigureMaster("0100", "0001", "0A0203", "01", "02", "0A", AddressOf Done.Record)
-                Converse(Device, Station, Frame("0A900000"), Frame("0A90000001" & "1234"))
+                Device.Converse(Station.Comm, Frame("0A900000"), Frame("0A90000001" & "1234"))
                 Assert.Equal({"Configure Host:True", "Configure Master:False"}, Done.WaitFor(2))
             Finally
                 Station.CloseComm()
@@ -88,7 +80,7 @@ Public Class BaseStationTests
             Try
                 Station.NodeId = "0001"
                 Station.FindAllNodes(AddressOf Done.Record)
-                Converse(Device, Station,
+                Device.Converse(Station.Comm,
                     Frame("01010001" & "1B"), Frame("FF0E" & "000100000000" & "0002"),
                     Frame("01020002" & "1B"), Frame("FF0E" & "000200000000" & "0003"))
                 Assert.Equal(Frame("01030003" & "1B"), Device.ReadFrame())
@@ -108,7 +100,7 @@ Public Class BaseStationTests
             Dim Done As New Callbacks
             Try
                 Station.BindNode("0001", "12345678", "0009", AddressOf Done.Record)
-                Converse(Device, Station, Frame("05B10001" & "12345678000901"), Frame("05B1000001"))
+                Device.Converse(Station.Comm, Frame("05B10001" & "12345678000901"), Frame("05B1000001"))
                 Assert.Equal({"Binding:True"}, Done.WaitFor(1))
                 Assert.Contains("0009", Station.NetworkNodes.ToArray())
             Finally
@@ -126,20 +118,20 @@ Public Class BaseStationTests
             Dim OnRead As BaseStation.IOReadCallback = Sub(NodeID, Pin, AnaOrDig, Pass, Value) Reads.Add(NodeID & " " & AnaOrDig & " " & Pass & " " & Value)
             Try
                 Station.ConfigureIO("0002", 3, "dig", "high", "out", AddressOf Done.Record)
-                Converse(Device, Station, Frame("0B900002" & "01" & "030100"), Frame("0B90000002" & "01"))
+                Device.Converse(Station.Comm, Frame("0B900002" & "01" & "030100"), Frame("0B90000002" & "01"))
                 Station.ConfigureIO("0002", 4, "ana", "", "in", AddressOf Done.Record)
-                Converse(Device, Station, Frame("0B900002" & "01" & "040400"), Frame("0B90000002" & "01"))
+                Device.Converse(Station.Comm, Frame("0B900002" & "01" & "040400"), Frame("0B90000002" & "01"))
 
                 Station.ReadIO("0002", "03", "ana", OnRead)
-                Converse(Device, Station, Frame("0B870002" & "02" & "02030000"), Frame("0B87000002" & "02" & "203412"))
+                Device.Converse(Station.Comm, Frame("0B870002" & "02" & "02030000"), Frame("0B87000002" & "02" & "203412"))
                 Station.ReadIO("0002", "03", "dig", OnRead)
-                Converse(Device, Station, Frame("0B870002" & "00" & "00030000"), Frame("0B87000002" & "00" & "030100"))
+                Device.Converse(Station.Comm, Frame("0B870002" & "00" & "00030000"), Frame("0B87000002" & "00" & "030100"))
                 Assert.Equal({"0002 ana True 1234", "0002 dig True 01"}, Reads)
 
                 Station.StartEdgeDetect(BaseStation.RisingFalling.RisingEdge, "0002", AddressOf Done.Record)
-                Converse(Device, Station, Frame("0BA50002" & "05" & "010000"), Frame("0BA5000002" & "05"))
+                Device.Converse(Station.Comm, Frame("0BA50002" & "05" & "010000"), Frame("0BA5000002" & "05"))
                 Station.StopEdgeDetect("0002", AddressOf Done.Record)
-                Converse(Device, Station, Frame("0BA50002" & "06" & "000001"), Frame("0BA5000002" & "06"))
+                Device.Converse(Station.Comm, Frame("0BA50002" & "06" & "000001"), Frame("0BA5000002" & "06"))
                 Assert.Equal({"General IO:True", "General IO:True", "Edge Detect:True", "Edge Detect:True"}, Done.WaitFor(4))
             Finally
                 Station.CloseComm()
@@ -156,12 +148,12 @@ Public Class BaseStationTests
                 Station.NodeId = "0001"
                 Dim Sync As String = "3C"
                 Station.ConfigureBaseStationSleepCycle("1F", Sync, AddressOf Done.Record)
-                Converse(Device, Station,
+                Device.Converse(Station.Comm,
                     Frame("02A100011E" & "0000"), Frame("02A1000001" & "1E"),
                     Frame("0280000120" & "3C00"), Frame("0280000001" & "20"),
                     Frame("0280000121" & "1F000000"), Frame("0280000001" & "21"))
                 Station.ConfigureFieldNodeSleepCycle("0002", "0A", BaseStation.DutyCycleSleepLevels.DeepSleep, AddressOf Done.Record)
-                Converse(Device, Station,
+                Device.Converse(Station.Comm,
                     Frame("019300021E"), Frame("0193000002" & "1E" & "0207"),
                     Frame("029400021E" & "0007"), Frame("0294000002" & "1E"),
                     Frame("029500021F" & "0A000000"), Frame("0295000002" & "1F"),
@@ -212,7 +204,7 @@ Public Class BaseStationTests
             Dim Done As New Callbacks
             Try
                 Station.SetAsBridge("0002", AddressOf Done.Record)
-                Converse(Device, Station,
+                Device.Converse(Station.Comm,
                     Frame("0280000227" & "00"), Frame("0280000002" & "27"),
                     Frame("0280000228" & "01"), Frame("0280000002" & "28"),
                     Frame("0280000229" & "01"), Frame("0280000002" & "29"))

@@ -6,10 +6,6 @@ Imports Xunit
 
 <Collection("serial")>
 Public Class DataLinkNodeTests
-    Friend Shared Function Frame(ByVal Body As String) As String
-        Return "00" & (Body.Length \ 2).ToString("X2") & Body & "04"
-    End Function
-
     <Fact>
     Public Sub SentInstructionRaisesNewInstructionAndReachesTheDevice()
         Using Device As New SerialDevice(41)
@@ -44,7 +40,7 @@ Public Class DataLinkNodeTests
             Node.Log = New Dataloggers.LogFile(LogPath)
             Node.LogMessages = True
             Node.NodeId = "0005"
-            Dim Frames As String() = {Frame("0A81000005" & "12345678"), Frame("FF0A0012ABCD"), Frame("FE0000123456780A1F"), Frame("FD021000"), Frame("FD02100000")}
+            Dim Frames As String() = {SerialDevice.Frame("0A81000005" & "12345678"), SerialDevice.Frame("FF0A0012ABCD"), SerialDevice.Frame("FE0000123456780A1F"), SerialDevice.Frame("FD021000"), SerialDevice.Frame("FD02100000")}
             Node.OpenComm(42, 19200, 8, Parity.None, StopBits.One)
             Try
                 Node.SendMessage("00040A81000004")

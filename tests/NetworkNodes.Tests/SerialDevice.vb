@@ -36,6 +36,11 @@ Public NotInheritable Class SerialDevice
         Device.Open()
     End Sub
 
+    ''' <summary>A frame around the body: 00, the body's length in bytes, the body, 04.</summary>
+    Public Shared Function Frame(ByVal Body As String) As String
+        Return "00" & (Body.Length \ 2).ToString("X2") & Body & "04"
+    End Function
+
     ''' <summary>Reads one frame (00, length, …, 04) that the program sent, as hex.</summary>
     Public Function ReadFrame() As String
         Dim Head As Byte() = Read(2)
@@ -43,7 +48,7 @@ Public NotInheritable Class SerialDevice
         Return BitConverter.ToString(Head).Replace("-", "") & BitConverter.ToString(Rest).Replace("-", "")
     End Function
 
-    Private Function Read(ByVal Count As Integer) As Byte()
+    Public Function Read(ByVal Count As Integer) As Byte()
         Dim Buffer(Count - 1) As Byte
         Dim Got As Integer = 0
         While Got < Count
@@ -60,6 +65,14 @@ Public NotInheritable Class SerialDevice
         Next
         Device.Write(Bytes, 0, Bytes.Length)
         Deliver(Framer, Bytes.Length)
+    End Sub
+
+    ''' <summary>Checks each frame the program sends and answers it with the reply that follows it.</summary>
+    Public Sub Converse(ByVal Framer As SerialPacket, ByVal ParamArray SentAndReplies As String())
+        For i As Integer = 0 To SentAndReplies.Length - 1 Step 2
+            Xunit.Assert.Equal(SentAndReplies(i), ReadFrame())
+            Answer(Framer, SentAndReplies(i + 1))
+        Next
     End Sub
 
     ''' <summary>Waits until the framer's port holds Count bytes, then runs its receive handler.</summary>
