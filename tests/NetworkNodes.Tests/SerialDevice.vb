@@ -118,3 +118,10 @@ Public Class Callbacks
         End SyncLock
     End Function
 End Class
+
+Public Module Stations
+    ''' <summary>Cuts a running time-out of the station short instead of waiting for it.</summary>
+    Public Sub Shorten(ByVal Station As NetworkNodes.BaseStation, ByVal TimerName As String)
+        CType(GetType(NetworkNodes.BaseStation).GetProperty(TimerName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Station), System.Timers.Timer).Interval = 50
+    End Sub
+End Module

@@ -1,5 +1,4 @@
 Imports System.Linq
-Imports System.Reflection
 Imports NetworkNodes
 Imports ProtocolPackets
 Imports Xunit
@@ -19,11 +18,6 @@ Public Class MasterNodeWindowTests
         Return Master
     End Function
 
-    ''' <summary>Cuts a running time-out of the station short instead of waiting for it.</summary>
-    Private Shared Sub Shorten(ByVal Master As DM2200MasterFrm, ByVal TimerName As String)
-        CType(GetType(BaseStation).GetProperty(TimerName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Master.BaseStation), System.Timers.Timer).Interval = 50
-    End Sub
-
     <Fact>
     Public Sub PortOpenInitializesTheNodeAndScansTheNetwork()
         Using Device As New SerialDevice(71), Main As DM2200MainApplication = OpenMain()
@@ -33,7 +27,7 @@ Public Class MasterNodeWindowTests
             Assert.Equal("Scanning Network", Master.Lbl_Scanning.Text)
             Device.Converse(Master.BaseStation.Comm, Frame("01010005" & "1B"), Frame("FF0E" & "000500000000" & "0006"))
             Assert.Equal(Frame("01020006" & "1B"), Device.ReadFrame())
-            Shorten(Master, "NetworkSearchTimeOutTimer")
+            Shorten(Master.BaseStation, "NetworkSearchTimeOutTimer")
             Pump(Function() Master.Combo_InstNodeId.Items.Count = 3)
             Assert.Equal(New Object() {"All ", "0005", "0006"}, Master.Combo_InstNodeId.Items.Cast(Of Object).ToArray())
             Assert.False(Master.Lbl_Scanning.Visible)
@@ -96,7 +90,7 @@ Public Class MasterNodeWindowTests
             Master.Combo_InstNodeId.Text = "All "
             Press(Master.Cmd_Send)
             Assert.Equal(Frame("01810002" & "47" & "01"), Device.ReadFrame())
-            Shorten(Master, "PollingTimeOutTimer")
+            Shorten(Master.BaseStation, "PollingTimeOutTimer")
             Assert.Equal(Frame("01810003" & "47" & "01"), Device.ReadFrame())
             Pump(Function() Not Master.Lbl_Scanning.Visible)
             Assert.False(Master.Lbl_Scanning.Visible)
