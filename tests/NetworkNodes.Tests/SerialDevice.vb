@@ -1,18 +1,18 @@
 Imports System.IO
-Imports System.IO.Ports
 Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports System.Threading
+Imports System.Windows.Forms
 Imports ProtocolPackets
 
 ''' <summary>
 ''' A stubs/serial pty pair linked as COM&lt;n&gt; in the working folder, with its device end open.
-''' Mono never raises DataReceived, so Answer calls the framer's receive handler itself.
+''' What is written there reaches the framer through its port's DataReceived thread.
 ''' </summary>
 Public NotInheritable Class SerialDevice
     Implements IDisposable
 
-    Public ReadOnly Device As SerialPort
+    Public ReadOnly Device As System.IO.Ports.SerialPort
     Private ReadOnly SocatPid As Integer
     Private ReadOnly Link As String
 
@@ -31,7 +31,7 @@ Public NotInheritable Class SerialDevice
             SocatPid = Integer.Parse(Regex.Match(Output, "socat pid: (\d+)").Groups(1).Value)
         End Using
         Link = Path.Combine(Dir, "COM" & Port)
-        Device = New SerialPort(Link & ".device", 19200)
+        Device = New System.IO.Ports.SerialPort(Link & ".device", 19200)
         Device.ReadTimeout = 3000
         Device.Open()
     End Sub
@@ -48,7 +48,9 @@ Public NotInheritable Class SerialDevice
         Return BitConverter.ToString(Head).Replace("-", "") & BitConverter.ToString(Rest).Replace("-", "")
     End Function
 
+    ''' <summary>Reads what the program sent; the windows' message loop runs while it waits.</summary>
     Public Function Read(ByVal Count As Integer) As Byte()
+        Pump(Function() Device.BytesToRead >= Count)
         Dim Buffer(Count - 1) As Byte
         Dim Got As Integer = 0
         While Got < Count
@@ -57,33 +59,35 @@ Public NotInheritable Class SerialDevice
         Return Buffer
     End Function
 
-    ''' <summary>Writes the hex bytes on the device end and runs the framer's receive handler on them.</summary>
-    Public Sub Answer(ByVal Framer As SerialPacket, ByVal Hex As String)
+    ''' <summary>
+    ''' Writes the hex frames on the device end and waits until the framer has handed each of them
+    ''' on (the program's handlers run before this one), then lets the windows show them.
+    ''' </summary>
+    Public Sub Answer(ByVal Framer As VersaMeshFramer, ByVal Hex As String)
         Dim Bytes(Hex.Length \ 2 - 1) As Byte
         For i As Integer = 0 To Bytes.Length - 1
             Bytes(i) = Convert.ToByte(Hex.Substring(i * 2, 2), 16)
         Next
+        Dim Frames As Integer = 0
+        Dim Start As Integer = 0
+        While Start < Bytes.Length
+            Frames += 1
+            Start += Bytes(Start + 1) + 3
+        End While
+        Dim HandedOn As Integer = 0
+        Dim Count As VersaMeshFramer.DataAvaliableHandler = Sub(Str, ClockTick) Interlocked.Increment(HandedOn)
+        AddHandler Framer.DataAvaliable, Count
         Device.Write(Bytes, 0, Bytes.Length)
-        Deliver(Framer, Bytes.Length)
+        Pump(Function() HandedOn = Frames)
+        RemoveHandler Framer.DataAvaliable, Count
     End Sub
 
     ''' <summary>Checks each frame the program sends and answers it with the reply that follows it.</summary>
-    Public Sub Converse(ByVal Framer As SerialPacket, ByVal ParamArray SentAndReplies As String())
+    Public Sub Converse(ByVal Framer As VersaMeshFramer, ByVal ParamArray SentAndReplies As String())
         For i As Integer = 0 To SentAndReplies.Length - 1 Step 2
             Xunit.Assert.Equal(SentAndReplies(i), ReadFrame())
             Answer(Framer, SentAndReplies(i + 1))
         Next
-    End Sub
-
-    ''' <summary>Waits until the framer's port holds Count bytes, then runs its receive handler.</summary>
-    Public Shared Sub Deliver(ByVal Framer As SerialPacket, ByVal Count As Integer)
-        Dim Port As SerialPort = CType(GetType(SerialPacket).GetField("m_SerialPort", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Framer), SerialPort)
-        Dim i As Integer = 0
-        While i < 300 AndAlso Port.BytesToRead < Count
-            Thread.Sleep(10)
-            i += 1
-        End While
-        Framer.GetType().GetMethod("RecieveBufferEvent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Framer, New Object() {Port, Nothing})
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -120,6 +124,19 @@ Public Class Callbacks
 End Class
 
 Public Module Stations
+    ''' <summary>
+    ''' Runs the message loop (the windows post what they show to it) until the condition holds,
+    ''' five seconds at most, and once more after.
+    ''' </summary>
+    Sub Pump(ByVal Condition As Func(Of Boolean))
+        For i As Integer = 1 To 500
+            If Condition() Then Exit For
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Next
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Cuts a running time-out of the station short instead of waiting for it.</summary>
     Public Sub Shorten(ByVal Station As NetworkNodes.BaseStation, ByVal TimerName As String)
         CType(GetType(NetworkNodes.BaseStation).GetProperty(TimerName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Station), System.Timers.Timer).Interval = 50

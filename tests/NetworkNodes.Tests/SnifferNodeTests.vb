@@ -18,7 +18,7 @@ Public Class SnifferNodeTests
             Node.Comm.Open(59, 9600, 8, Parity.None, StopBits.One)
             Try
                 Device.Device.Write("[0012 06 1F]" & vbLf)
-                SerialDevice.Deliver(Node.Comm, 13)
+                Pump(Function() Packets.Count = 1)
                 Assert.Equal({"[0012 06 1F]"}, Packets)
                 Assert.InRange(Times(0), 2.0, 10.0)
             Finally

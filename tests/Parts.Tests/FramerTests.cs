@@ -1,6 +1,7 @@
 using System.Collections.Generic;
 using System.IO.Ports;
 using System.Text;
+using System.Threading;
 using ProtocolPackets;
 using Xunit;
 
@@ -24,7 +25,7 @@ public class FramerTests {
                 // Junk before the start byte is dropped; two frames in one read give two events.
                 byte[] input = { 0xAA, 0xBB, 0x00, 0x02, 0x0A, 0x01, 0x04, 0x00, 0x03, 0xFF, 0x0A, 0x12, 0x04 };
                 device.Write(input);
-                SerialDevice.Deliver(framer, input.Length);
+                SerialDevice.WaitUntil(() => frames.Count == 2);
                 Assert.Equal(new[] { "00020A0104", "0003FF0A1204" }, frames);
             } finally {
                 framer.Close();
@@ -42,10 +43,10 @@ public class FramerTests {
             framer.Open(22, 19200, 8, Parity.None, StopBits.One);
             try {
                 device.Write(new byte[] { 0x00, 0x03, 0x01 });
-                SerialDevice.Deliver(framer, 3);
+                Thread.Sleep(200);
                 Assert.Empty(frames);
                 device.Write(new byte[] { 0x05, 0x00, 0x04 });
-                SerialDevice.Deliver(framer, 3);
+                SerialDevice.WaitUntil(() => frames.Count == 1);
                 Assert.Equal(new[] { "000301050004" }, frames);
             } finally {
                 framer.Close();
@@ -64,7 +65,7 @@ public class FramerTests {
             try {
                 byte[] input = Encoding.ASCII.GetBytes("noise[0012 0A 06 1F]\n");
                 device.Write(input);
-                SerialDevice.Deliver(framer, input.Length);
+                SerialDevice.WaitUntil(() => lines.Count == 1);
                 Assert.Equal(new[] { "[0012 0A 06 1F]" }, lines);
             } finally {
                 framer.Close();

@@ -2,14 +2,12 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.IO.Ports;
-using System.Reflection;
 using System.Text.RegularExpressions;
 using System.Threading;
-using ProtocolPackets;
 
 /// <summary>
 /// A stubs/serial pty pair linked as COM&lt;n&gt; in the working folder, with its device end open.
-/// Mono never raises DataReceived, so Deliver calls the framer's receive handler itself.
+/// What is written there reaches the framer through its port's DataReceived thread.
 /// </summary>
 sealed class SerialDevice : IDisposable {
     public readonly SerialPort Device;
@@ -43,11 +41,9 @@ sealed class SerialDevice : IDisposable {
         return buffer;
     }
 
-    /// <summary>Waits until the framer's port holds count bytes, then runs its receive handler.</summary>
-    public static void Deliver(SerialPacket framer, int count) {
-        var port = (SerialPort)typeof(SerialPacket).GetField("m_SerialPort", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(framer);
-        for (int i = 0; i < 300 && port.BytesToRead < count; i++) Thread.Sleep(10);
-        framer.GetType().GetMethod("RecieveBufferEvent", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(framer, new object[] { port, null });
+    /// <summary>Waits, five seconds at most, until the program has done what the condition checks.</summary>
+    public static void WaitUntil(Func<bool> condition) {
+        for (int i = 0; i < 500 && !condition(); i++) Thread.Sleep(10);
     }
 
     public void Dispose() {

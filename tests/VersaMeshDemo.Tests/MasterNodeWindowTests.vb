@@ -191,7 +191,7 @@ Public Class MasterNodeWindowTests
             Master.Txt_EdgeNodeID.Text = "0002"
             Press(Master.Cmd_IntAlarm)
             Device.Converse(Comm, Frame("0BA50002" & "05" & "010000"), Frame("0BA5000002" & "05"))
-            Handle(Master, "Txt_IntAlarmRiseFall_TextChanged")
+            Click(Master.Txt_IntAlarmRiseFall)
             Press(Master.Cmd_IntAlarm)
             Device.Converse(Comm, Frame("0BA50002" & "05" & "000000"), Frame("0BA5000002" & "05"))
             Press(Master.Cmd_EdgeIOStop)
@@ -233,7 +233,7 @@ Public Class MasterNodeWindowTests
                 Frame("0280000520" & "3C00"), Frame("0280000005" & "20"),
                 Frame("0280000521" & "1F000000"), Frame("0280000005" & "21"))
 
-            Handle(Master, "Txt_ModeSleepLevel_TextChanged")
+            Click(Master.Txt_ModeSleepLevel)
             Assert.Equal("Deep Sleep", Master.Txt_ModeSleepLevel.Text)
             Master.Txt_ModeNodeId.Text = "0002"
             Master.Txt_ModeSleepDuration.Text = "0A"

@@ -1,7 +1,5 @@
-Imports System.ComponentModel
-Imports System.IO
+Imports System.Linq
 Imports System.Reflection
-Imports System.Threading
 Imports System.Windows.Forms
 
 ''' <summary>Drives the program's windows as a user would, and reads what they keep private.</summary>
@@ -15,9 +13,12 @@ Friend Module Reach
         Return Target.GetType().GetProperty(Name, Flags).GetValue(Target)
     End Function
 
-    ''' <summary>Calls a private handler, as a click on a text box does.</summary>
-    Sub Handle(ByVal Target As Object, ByVal Name As String)
-        Target.GetType().GetMethod(Name, Flags).Invoke(Target, New Object() {Target, EventArgs.Empty})
+    ''' <summary>Clicks a control that has no PerformClick (a text box): the mouse goes down and up on it.</summary>
+    Sub Click(ByVal Target As Control)
+        For Each Msg As Integer In {&H201, &H202}
+            Dim M As Message = Message.Create(Target.Handle, Msg, New IntPtr(If(Msg = &H201, 1, 0)), IntPtr.Zero)
+            Target.WindowTarget.OnMessage(M)
+        Next
     End Sub
 
     ''' <summary>Brings the button's tab page to the front, as a user would, and clicks it.</summary>
@@ -31,25 +32,30 @@ Friend Module Reach
         Button.PerformClick()
     End Sub
 
-    ''' <summary>Runs the message loop until the condition holds (calls posted from other threads land here).</summary>
-    Sub Pump(ByVal Condition As Func(Of Boolean))
-        For i As Integer = 1 To 500
-            If Condition() Then Return
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Next
-    End Sub
-
     Function OpenMain() As DM2200MainApplication
         Dim Main As New DM2200MainApplication
         Main.Show()
         Return Main
     End Function
 
-    ''' <summary>Log › Open Log with the file name given to the save dialog.</summary>
+    ''' <summary>
+    ''' Log › Open Log, typing the file name into the save dialog and pressing Save. The test's file
+    ''' may exist already: the question whether to replace it (a message box) is turned off.
+    ''' </summary>
     Sub OpenLog(ByVal Main As DM2200MainApplication, ByVal LogPath As String)
-        Main.SaveFileDialog1.FileName = LogPath
-        Main.GetType().GetMethod("SaveFileDialog1_FileOk", Flags).Invoke(Main, New Object() {Main.SaveFileDialog1, New CancelEventArgs})
+        Main.SaveFileDialog1.OverwritePrompt = False
+        Dim Answer As New Timer With {.Interval = 100}
+        AddHandler Answer.Tick, Sub()
+                                    Dim Dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Text = "Save As")
+                                    If Dialog Is Nothing Then Return
+                                    Answer.Stop()
+                                    Dim Label As Label = Dialog.Controls.OfType(Of Label).Single(Function(L) L.Text = "File name:")
+                                    Dialog.Controls.OfType(Of ComboBox).Single(Function(C) C.Top = Label.Top).Text = LogPath
+                                    Dialog.Controls.OfType(Of Button).Single(Function(B) B.Text = "Save").PerformClick()
+                                End Sub
+        Answer.Start()
+        Main.Mnu_OpenLog.PerformClick()
+        Answer.Dispose()
     End Sub
 
     Function Log(ByVal Main As DM2200MainApplication) As Dataloggers.LogFile

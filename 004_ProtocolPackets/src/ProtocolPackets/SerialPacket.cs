@@ -65,10 +65,11 @@ namespace ProtocolPackets
                     m_SerialPort.DataBits = dataBits;
                     m_SerialPort.StopBits = stopBits;
                     m_SerialPort.RtsEnable = false;
-                    // ReceivedBytesThreshold (1: DataReceived for every byte, so handlers must
-                    // cope with partial frames) and DiscardNull (false) keep their defaults: Mono's
-                    // SerialPort throws NotImplementedException when either is set.
+                    // A threshold of 1 raises DataReceived for every byte that arrives, so
+                    // handlers must cope with partial frames.
+                    m_SerialPort.ReceivedBytesThreshold = 1;
                     m_SerialPort.ReadBufferSize = 2000;
+                    m_SerialPort.DiscardNull = false;
                     m_SerialPort.Open();
                     // The handler is attached after Open, so bytes that arrive before this line
                     // raise no event.
