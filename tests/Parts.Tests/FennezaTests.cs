@@ -14,8 +14,8 @@ public class FennezaTests {
             FennezaPacket received = null;
             var arrived = new ManualResetEvent(false);
             gateway.DataAvaliable += (packet, tick) => { received = packet.Copy(); arrived.Set(); };
-            // The connection stays open: the gateway's read loop never ends by itself.
-            TcpClient peer = listener.AcceptTcpClient();
+            // The gateway is closed at the end with its read pending; the read loop stops there.
+            using (TcpClient peer = listener.AcceptTcpClient())
             {
                 NetworkStream stream = peer.GetStream();
                 stream.ReadTimeout = 5000;
@@ -31,6 +31,7 @@ public class FennezaTests {
                 byte[] bytes = incoming.ToByteArray();
                 stream.Write(bytes, 0, bytes.Length);
                 Assert.True(arrived.WaitOne(5000));
+                gateway.Close();
             }
             Assert.Equal(FennezaPacketType.MNM_Packet, received.Type);
             Assert.Equal(FennezaPacketOption.SNIFF_QSA, received.Option);

@@ -81,6 +81,8 @@ namespace Fenneza
 
         private void HeaderCallback(IAsyncResult ar)
         {
+            // Once Close has run, the read it cut off ends the loop.
+            if (!ReadyToSend) { return; }
             try
             {
                 //Parse header & get payload length
@@ -104,6 +106,7 @@ namespace Fenneza
             {
                 // After a bad header, reading starts again at the next 12 bytes; a stream that has
                 // slipped out of alignment stays out.
+                if (!ReadyToSend) { return; }
                 RecvBuffer = new byte[HeaderSize];
                 ServerStream.BeginRead(RecvBuffer, 0, RecvBuffer.Length, new AsyncCallback(HeaderCallback), Server);
             }
@@ -127,6 +130,7 @@ namespace Fenneza
             }
             catch (Exception e)
             {
+                if (!ReadyToSend) { return; }
                 throw new Exception("Invalid Payload.", e);
             }
             // Raised on the I/O thread, and it throws if no handler is attached.
