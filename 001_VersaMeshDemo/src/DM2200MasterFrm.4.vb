@@ -19,6 +19,7 @@ Partial Public Class DM2200MasterFrm
         MsgStCounts = 0
         Txt_PulseMode.Text = "Counter Reset"
         Edge = RisingFalling.RisingEdge
+        FieldNodeSleepLevel = DutyCycleSleepLevels.NoSleep
 
         Combo_InstOpCode.Items.Add(Op_Codes.CMD_SET)
         Combo_InstOpCode.Items.Add(Op_Codes.CMD_GET)

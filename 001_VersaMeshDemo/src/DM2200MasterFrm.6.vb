@@ -154,8 +154,8 @@ Partial Public Class DM2200MasterFrm
                                 AutoInst.OpCode = ProtocolPackets.Op_Codes.CMD_IO
                                 AutoInst.OpRef = 80
                                 AutoInst.Payload = Txt_IOSetCounter.Text
-                                ' Only "Rising" sends IOREGSET. Any other text sends IOREGRESET,
-                                ' and its reply falls to Case Else below.
+                                ' Only "Rising" sends IOREGSET. Any other text sends IOREGRESET;
+                                ' either reply goes on to the edge mode below.
                                 If Txt_PulseRiseFall.Text = "Rising" Then
                                     AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CNT_START_RISING
                                 Else : AutoInst.PayloadCmd = ProtocolPackets.IO_SubCommands.IO_CNT_START_FALLING
@@ -167,7 +167,7 @@ Partial Public Class DM2200MasterFrm
                             End Try
                         End If
 
-                    Case ProtocolPackets.IO_SubCommands.IO_CNT_START_RISING
+                    Case ProtocolPackets.IO_SubCommands.IO_CNT_START_RISING, ProtocolPackets.IO_SubCommands.IO_CNT_START_FALLING
                         If R.returnCode = ProtocolPackets.return_Codes.RC_ERES Then
                             MessageBox.Show("The field node already has the counter active.")
                             ConfigurePulseCounting = False

@@ -275,7 +275,7 @@ Partial Public Class DM2200MasterFrm
     Public AnalogInput As Boolean
     Dim ConfigurePulseCounting As Boolean
     ''' <summary>
-    ''' Edge and FieldNodeSleepLevel start at their enum's zero value until they are assigned.
+    ''' Form1_Load sets Edge and FieldNodeSleepLevel to match the captions the window opens with.
     ''' </summary>
     Dim Edge As NetworkNodes.BaseStation.RisingFalling
     Dim FieldNodeSleepLevel As NetworkNodes.BaseStation.DutyCycleSleepLevels

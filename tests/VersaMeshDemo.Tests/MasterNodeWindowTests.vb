@@ -203,10 +203,12 @@ Public Class MasterNodeWindowTests
             Master.Txt_PulseNodeId.Text = "0002"
             Master.Txt_IOSetCompare.Text = "000100"
             Master.Txt_IOSetCounter.Text = "000200"
+            Click(Master.Txt_PulseRiseFall)
+            Assert.Equal("Falling", Master.Txt_PulseRiseFall.Text)
             Press(Master.Cmd_StartPulseCnt)
             Device.Converse(Comm,
                 Frame("0B800002" & "04" & "000100"), Frame("0B80000002" & "04"),
-                Frame("0B800002" & "13" & "000200"), Frame("0B80000002" & "13"),
+                Frame("0B800002" & "03" & "000200"), Frame("0B80000002" & "03"),
                 Frame("0B800002" & "0D" & "000300"), Frame("0B80000002" & "0D"),
                 Frame("0B800002" & "0B" & "000000"), Frame("0B80000002" & "0B"))
             Press(Master.Cmd_PulseRead)
@@ -233,8 +235,7 @@ Public Class MasterNodeWindowTests
                 Frame("0280000520" & "3C00"), Frame("0280000005" & "20"),
                 Frame("0280000521" & "1F000000"), Frame("0280000005" & "21"))
 
-            Click(Master.Txt_ModeSleepLevel)
-            Assert.Equal("Deep Sleep", Master.Txt_ModeSleepLevel.Text)
+            Assert.Equal("No Sleep", Master.Txt_ModeSleepLevel.Text)
             Master.Txt_ModeNodeId.Text = "0002"
             Master.Txt_ModeSleepDuration.Text = "0A"
             Press(Master.Cmd_ModeFieldConf)
@@ -242,7 +243,7 @@ Public Class MasterNodeWindowTests
                 Frame("019300021E"), Frame("0193000002" & "1E" & "0207"),
                 Frame("029400021E" & "0007"), Frame("0294000002" & "1E"),
                 Frame("029500021F" & "0A000000"), Frame("0295000002" & "1F"),
-                Frame("029600021E" & "0100"), Frame("0296000002" & "1E"))
+                Frame("029600021E" & "0102"), Frame("0296000002" & "1E"))
 
             Press(Master.Cmd_ModeMasterStart)
             Assert.Equal(Frame("029600051E" & "0200"), Device.ReadFrame())
