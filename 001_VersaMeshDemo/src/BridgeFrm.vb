@@ -269,7 +269,7 @@ Public Class BridgeFrm
                 Cmd_Send.Enabled = CanSendInst()
             Else
                 MsgBox("Port not open.")
-                Opcode = True
+                Opcode = False
             End If
 
         Catch ex As Exception
@@ -299,9 +299,10 @@ Public Class BridgeFrm
     Private Sub Inst_Address(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Txt_InstAddress.TextChanged
         Try
             If Cmd_Port.Text = "Close" Then
-                ' Addresses must be exactly 4 characters. Any other length disables Send and
-                ' leaves Inst.ToNode as it was.
+                ' Addresses must be exactly 4 characters. Any other length disables Send until a
+                ' new address is entered, and leaves Inst.ToNode as it was.
                 If (Txt_InstAddress.Text.Length <> 4) Then
+                    NodeIdSelected = False
                     Cmd_Send.Enabled = False
                     Exit Sub
                 End If

@@ -96,7 +96,6 @@ Partial Public Class DM2200MainApplication
             dataNode.LogMessages = False
             mainChild.Cmd_MsgLogOn.Text = "Log Messages"
         End If
-        mainChild = New SnifferFrm
         mainChild.MdiParent = Me
         mainChild.Node = dataNode
         Me.SnifferFrmList.Add(mainChild)
@@ -254,7 +253,7 @@ Partial Public Class DM2200MainApplication
             Try
                 For Each sniffPort In Me.SnifferFrmList
                     sniffPort.Node.LogMessages = False
-                    sniffPort.Cmd_MsgLogOn.Text = "End Logging"
+                    sniffPort.Cmd_MsgLogOn.Text = "Log Messages"
 
                 Next
             Catch

@@ -418,9 +418,14 @@ Partial Public Class DM2200MasterFrm
     Private Sub Combo_InstNodeId_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Combo_InstNodeId.TextChanged
         Try
             ' Only four-character entries are accepted as a target. Shorter or longer text
-            ' disables Send and leaves Inst.ToNode unchanged.
+            ' disables Send, and Poll until a new ID is entered (Stop stays while polling), and
+            ' leaves Inst.ToNode unchanged.
             If Combo_InstNodeId.Text.Length <> 4 Then
                 Cmd_Send.Enabled = False
+                If Cmd_poll.Text = "Poll" Then
+                    NodeId = False
+                    Cmd_poll.Enabled = False
+                End If
 
             Else
 
@@ -550,8 +555,8 @@ Partial Public Class DM2200MasterFrm
     Private Sub Cmd_poll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cmd_poll.Click
         Try
             If Cmd_Port.Text = "Close" Then
-                ' The interval must pass IsNumeric before CInt converts it.
-                If IsNumeric(Txt_PollingInterval.Text) Then
+                ' The interval must pass IsNumeric before CInt converts it; Stop needs none.
+                If IsNumeric(Txt_PollingInterval.Text) OrElse Cmd_poll.Text = "Stop" Then
                     If Cmd_poll.Text = "Poll" Then
                         ' The instruction is rebuilt from the current controls so that the poll
                         ' uses what is shown.

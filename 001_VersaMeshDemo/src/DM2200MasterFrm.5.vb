@@ -504,13 +504,13 @@ Partial Public Class DM2200MasterFrm
         Else
 
             If Me.InvokeRequired Then
-                ' When called off the UI thread, success runs FinishedBinding, which also
-                ' resets the node list.
+                ' Success runs FinishedBinding on the UI thread, which also resets the node
+                ' list.
                 Dim MyDeligate As New Callback2(AddressOf FinishedBinding)
                 Me.BeginInvoke(MyDeligate)
 
             Else
-                UnLockCursor()
+                FinishedBinding()
             End If
 
         End If

@@ -382,7 +382,7 @@ Partial Public Class DM2200MasterFrm
         Try
             If Cmd_Port.Text = "Close" Then
                 Dim Callback As DataLinkNode.MacroCallback = AddressOf MasterSleepConfHandle
-                ' Locked here and unlocked only in MasterSleepConfHandle.
+                ' Locked here and unlocked in MasterSleepConfHandle, or below if the call fails.
                 LockCursor()
                 BaseStation.ConfigureBaseStationSleepCycle( _
                     BigEndian_LittleEndian(Txt_ModeMasterRest.Text), _
@@ -390,6 +390,7 @@ Partial Public Class DM2200MasterFrm
             Else : MessageBox.Show("Port not open.")
             End If
         Catch ex As Exception
+            UnLockCursor()
             MessageBox.Show(ex.Message)
         End Try
     End Sub
@@ -415,7 +416,7 @@ Partial Public Class DM2200MasterFrm
                 ' the ID is not empty.
                 If Txt_ModeNodeId.Text.Length = 4 Then
                     Dim Callback As DataLinkNode.MacroCallback = AddressOf FieldNodeSleepConfHandle
-                    ' Locked here and unlocked only in FieldNodeSleepConfHandle.
+                    ' Locked here and unlocked in FieldNodeSleepConfHandle, or below if the call fails.
                     LockCursor()
                     BaseStation.ConfigureFieldNodeSleepCycle( _
                         Txt_ModeNodeId.Text, _
@@ -426,6 +427,7 @@ Partial Public Class DM2200MasterFrm
             Else : MessageBox.Show("Port not open.")
             End If
         Catch ex As Exception
+            UnLockCursor()
             MessageBox.Show(ex.Message)
         End Try
     End Sub

@@ -39,11 +39,13 @@ Public Class SnifferFrm
                     Node.Comm.AsciiorBinary = DataOptions.HexDec
 
                 Catch ex As Exception
-
+                    Cmd_Port.Text = "Open"
                     System.Windows.Forms.MessageBox.Show(ex.ToString)
                 End Try
 
             Else
+                ' The lock-up timer would reopen the port; the first packet after Open starts it again.
+                PortLockUpFix.Enabled = False
                 Node.Comm.Close()
                 Cmd_Port.Text = "Open"
                 Txt_PortNumber.ReadOnly = False

@@ -57,6 +57,11 @@ Public Class FieldNodeWindowTests
             Field.Txt_SerialData.Text = "hello"
             Press(Field.Cmd_SerialSEnd)
             Assert.Equal("hello", Encoding.ASCII.GetString(Device.Read(5)))
+
+            ' An address cut to another length keeps Send off until a new address is entered.
+            Field.Txt_InstAddress.Text = "000"
+            Field.Txt_InstPayload.Text = "01"
+            Assert.False(Field.Cmd_Send.Enabled)
         End Using
     End Sub
 

@@ -56,8 +56,10 @@ Public Class MainWindowTests
             Using Main As DM2200MainApplication = OpenMain()
                 Main.MenuBridge.PerformClick()
                 Main.MenuHost.PerformClick()
+                Main.Mnu_Sniffer.PerformClick()
                 Dim Field As BridgeFrm = Main.MdiChildren.OfType(Of BridgeFrm).Single()
                 Dim Master As DM2200MasterFrm = Main.MdiChildren.OfType(Of DM2200MasterFrm).Single()
+                Dim Sniffer As SnifferFrm = Main.MdiChildren.OfType(Of SnifferFrm).Single()
                 OpenLog(Main, LogPath)
                 Assert.True(Log(Main).LogFileAvaliable)
 
@@ -66,11 +68,14 @@ Public Class MainWindowTests
                 Assert.Equal("End Logging", Field.Cmd_MsgLogOn.Text)
                 Assert.True(Master.BaseStation.LogMessages)
                 Assert.Equal("End Logging", Master.Cmd_MsgLogOn.Text)
+                Assert.Equal("End Logging", Sniffer.Cmd_MsgLogOn.Text)
 
                 Main.Mnu_LoggingOff.PerformClick()
                 Assert.False(Field.Node.LogMessages)
                 Assert.Equal("Log Messages", Field.Cmd_MsgLogOn.Text)
                 Assert.False(Master.BaseStation.LogMessages)
+                Assert.False(Sniffer.Node.LogMessages)
+                Assert.Equal("Log Messages", Sniffer.Cmd_MsgLogOn.Text)
 
                 ' A window's own button switches its logging while a log is open.
                 Master.Cmd_MsgLogOn.PerformClick()
@@ -86,5 +91,25 @@ Public Class MainWindowTests
         Finally
             File.Delete(LogPath)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub SnifferWindowShowsEachPacketWithItsTypeAndAClosedPortStaysClosed()
+        Using Device As New SerialDevice(65), Main As DM2200MainApplication = OpenMain()
+            Main.Mnu_Sniffer.PerformClick()
+            Dim Sniffer As SnifferFrm = Main.MdiChildren.OfType(Of SnifferFrm).Single()
+            Sniffer.Txt_PortNumber.Text = "65"
+            Sniffer.Cmd_Port.PerformClick()
+            Device.Device.Write("[0012 06 1F 10]" & vbLf)
+            Pump(Function() Sniffer.Txt_Messages.Text <> "")
+            Assert.Contains("s-Msg ST-[0012 06 1F 10]", Sniffer.Txt_Messages.Text)
+
+            ' The lock-up timer, started by the packet, must not reopen the port the user closed.
+            Sniffer.Cmd_Port.PerformClick()
+            Assert.Equal("Open", Sniffer.Cmd_Port.Text)
+            Dim Waited As Date = Date.Now.AddMilliseconds(500)
+            Pump(Function() Date.Now > Waited)
+            Assert.False(Sniffer.Node.Comm.IsOpen())
+        End Using
     End Sub
 End Class
