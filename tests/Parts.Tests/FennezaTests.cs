@@ -45,6 +45,50 @@ public class FennezaTests {
     }
 
     [Fact]
+    public void GatewayReadsWholePacketsHoweverTheyArriveAndStopsAtTheFarEndsClose() {
+        var listener = new TcpListener(IPAddress.Loopback, 0);
+        listener.Start();
+        try {
+            var gateway = new FennezaGateway(IPAddress.Loopback, ((IPEndPoint)listener.LocalEndpoint).Port);
+            var errors = new System.Collections.Generic.List<string>();
+            gateway.PacketError += (sender, str) => errors.Add(str);
+            var payloads = new System.Collections.Concurrent.BlockingCollection<string>();
+            using (TcpClient peer = listener.AcceptTcpClient())
+            {
+                NetworkStream stream = peer.GetStream();
+                byte[] first = new FennezaPacket(FennezaPacketType.MNM_Packet, FennezaPacketOption.SNIFF_QSA, "11").ToByteArray();
+                byte[] second = new FennezaPacket(FennezaPacketType.MNM_Packet, FennezaPacketOption.SNIFF_QSA, "2222").ToByteArray();
+                byte[] third = new FennezaPacket(FennezaPacketType.MNM_Packet, FennezaPacketOption.SNIFF_QSA, "33").ToByteArray();
+
+                // A packet before any handler is attached is passed over.
+                stream.Write(first, 0, first.Length);
+                Thread.Sleep(300);
+                // A handler slower than the wire still sees its own packet.
+                gateway.DataAvaliable += (packet, tick) => { Thread.Sleep(200); payloads.Add(packet.Payload); };
+
+                // A header cut in two segments.
+                stream.Write(second, 0, 5);
+                stream.Flush();
+                Thread.Sleep(200);
+                stream.Write(second, 5, second.Length - 5);
+                stream.Write(third, 0, third.Length);
+                string got;
+                Assert.True(payloads.TryTake(out got, 5000));
+                Assert.Equal("2222", got);
+                Assert.True(payloads.TryTake(out got, 5000));
+                Assert.Equal("33", got);
+            }
+            // The far end's close ends the read loop: nothing more is parsed or reported.
+            Thread.Sleep(300);
+            Assert.Empty(errors);
+            Assert.Equal(0, payloads.Count);
+            gateway.Close();
+        } finally {
+            listener.Stop();
+        }
+    }
+
+    [Fact]
     public void ParsePacketReadsWhatToByteArrayWrites() {
         var packet = new FennezaPacket(FennezaPacketType.CLI_AUTH, FennezaPacketOption.SNIFF_BOTH, "ABC") { PayloadIsASCII = true, TimeStampS = 258, TimeStampmS = 65537 };
         var parsed = new FennezaPacket();

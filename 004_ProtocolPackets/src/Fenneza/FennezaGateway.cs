@@ -78,6 +78,26 @@ namespace Fenneza
         protected NetworkStream ServerStream;
         protected byte HeaderSize = 12;
         private byte[] RecvBuffer;
+        // How much of RecvBuffer the reads have filled so far.
+        private int Received;
+
+        /// <summary>
+        /// Ends a read and tells whether RecvBuffer is now full. A short read goes on into the rest
+        /// of the buffer with the same callback; 0 bytes is the far end's close, which ends the loop.
+        /// </summary>
+        private bool Filled(IAsyncResult ar, AsyncCallback Next, object State)
+        {
+            int Count = ServerStream.EndRead(ar);
+            if (Count == 0) { return false; }
+            Received += Count;
+            if (Received < RecvBuffer.Length)
+            {
+                ServerStream.BeginRead(RecvBuffer, Received, RecvBuffer.Length - Received, Next, State);
+                return false;
+            }
+            Received = 0;
+            return true;
+        }
 
         private void HeaderCallback(IAsyncResult ar)
         {
@@ -85,6 +105,7 @@ namespace Fenneza
             if (!ReadyToSend) { return; }
             try
             {
+                if (!Filled(ar, new AsyncCallback(HeaderCallback), Server)) { return; }
                 //Parse header & get payload length
                 Int16 payloadlength = IncomingPacket.ParseHeader(RecvBuffer);
                 // The header buffer is swapped for a payload buffer sized by the header; the
@@ -99,14 +120,19 @@ namespace Fenneza
                 else
                 {
                     //seek next header
+                    RecvBuffer = new byte[HeaderSize];
                     ServerStream.BeginRead(RecvBuffer, 0, RecvBuffer.Length, new AsyncCallback(HeaderCallback), Server);
                 }
             }
-            catch (System.Exception)
+            catch (System.Exception e)
             {
                 // After a bad header, reading starts again at the next 12 bytes; a stream that has
-                // slipped out of alignment stays out.
+                // slipped out of alignment stays out. The caller is told of each error, and a lost
+                // connection ends the loop.
                 if (!ReadyToSend) { return; }
+                if (PacketError != null) { PacketError(this, e.Message); }
+                if (e is System.IO.IOException) { return; }
+                Received = 0;
                 RecvBuffer = new byte[HeaderSize];
                 ServerStream.BeginRead(RecvBuffer, 0, RecvBuffer.Length, new AsyncCallback(HeaderCallback), Server);
             }
@@ -120,26 +146,40 @@ namespace Fenneza
 
             try
             {
-                // Ticks divided by 10,000,000 gives whole seconds, because integer division
-                // happens before the value becomes a double.
-                ClockTickS = RTools.Util.HighResClock.NowTicks / 10000000;
+                if (!Filled(ar, new AsyncCallback(PayloadCallback), MyData)) { return; }
+                // Ticks are 100 ns, so this gives seconds with their fraction.
+                ClockTickS = RTools.Util.HighResClock.NowTicks / 10000000.0;
                 // Stores the payload as hex text, two chars per received byte.
                 MyData.PayloadByteArray = RecvBuffer;
+                // The next header goes into a packet of its own, so handlers keep this one.
+                IncomingPacket = new FennezaPacket();
                 RecvBuffer = new byte[HeaderSize];
                 ServerStream.BeginRead(RecvBuffer, 0, HeaderSize, new AsyncCallback(HeaderCallback), Server);
             }
             catch (Exception e)
             {
                 if (!ReadyToSend) { return; }
-                throw new Exception("Invalid Payload.", e);
+                // No one could catch a throw on the I/O thread; the caller is told instead.
+                if (PacketError != null) { PacketError(this, "Invalid Payload. " + e.Message); }
+                return;
             }
-            // Raised on the I/O thread, and it throws if no handler is attached.
-            DataAvaliable(MyData, ClockTickS);
+            // Raised on the I/O thread.
+            if (DataAvaliable != null) { DataAvaliable(MyData, ClockTickS); }
         }
 
         private void SendCallback(IAsyncResult ar)
         {
             FennezaPacket MyData = (FennezaPacket)ar.AsyncState;
+            try
+            {
+                ServerStream.EndWrite(ar);
+            }
+            catch (Exception e)
+            {
+                // A failed write is reported as an error, not as sent.
+                if (PacketError != null) { PacketError(this, e.Message); }
+                return;
+            }
             if (DataSent != null) { DataSent(MyData, 0); }
         }
         #endregion
