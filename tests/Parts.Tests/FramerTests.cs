@@ -27,6 +27,11 @@ public class FramerTests {
                 device.Write(input);
                 SerialDevice.WaitUntil(() => frames.Count == 2);
                 Assert.Equal(new[] { "00020A0104", "0003FF0A1204" }, frames);
+
+                // A frame whose end byte is wrong, then zero lengths, are passed over; the frame after them comes out.
+                device.Write(new byte[] { 0x00, 0x02, 0x0A, 0x01, 0x05, 0x00, 0x00, 0x00, 0x03, 0x0A, 0x01, 0x02, 0x04 });
+                SerialDevice.WaitUntil(() => frames.Count == 3);
+                Assert.Equal(new[] { "00020A0104", "0003FF0A1204", "00030A010204" }, frames);
             } finally {
                 framer.Close();
             }
@@ -48,6 +53,10 @@ public class FramerTests {
                 device.Write(new byte[] { 0x05, 0x00, 0x04 });
                 SerialDevice.WaitUntil(() => frames.Count == 1);
                 Assert.Equal(new[] { "000301050004" }, frames);
+
+                // With no DataSent handler a hex send still goes out.
+                framer.SendMessage("00020A0104");
+                Assert.Equal(new byte[] { 0x00, 0x02, 0x0A, 0x01, 0x04 }, device.Read(5));
             } finally {
                 framer.Close();
             }

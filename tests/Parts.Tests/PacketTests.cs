@@ -66,5 +66,13 @@ public class PacketTests {
 
         Assert.Throws<InvalidTypeException>(() => d.ParseASCIIString("0004FE02100004"));
         Assert.Throws<InvalidTypeException>(() => d.ParseASCIIString("0005FD0210000004"));
+
+        // The system reset code; frames too short for the type or the code are not diagnostics.
+        d.ParseASCIIString("0004FD00EC0004");
+        Assert.Equal("Sytem Error Reset.", d.GetErrorMsg());
+        Assert.True(d.IsDiagnosticMsg("0004FD02100004"));
+        Assert.False(d.IsDiagnosticMsg("0004"));
+        Assert.Throws<InvalidTypeException>(() => d.ParseASCIIString("0004"));
+        Assert.Throws<InvalidTypeException>(() => d.ParseASCIIString("0004FD0204"));
     }
 }

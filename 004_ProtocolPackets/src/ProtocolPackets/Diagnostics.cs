@@ -36,8 +36,8 @@ namespace ProtocolPackets {
                 return "No Errors";
             } else if (Level_Area == DiagnosticLevel.System_Err) {
                 // Codes are compared as exact strings, so hex letter case must match, for example
-                // "EC" and not "ec".
-                if (Info_Val == "EC")
+                // "EC" and not "ec". The reset code names only its first byte.
+                if (Info_Val.StartsWith("EC"))
                     return "Sytem Error Reset.";
                 else if (Info_Val == "1000")
                     return "Net Init Failed, Reset.";
@@ -111,11 +111,11 @@ namespace ProtocolPackets {
         }
 
         public bool IsDiagnosticMsg(string str) {
-            // Strings of length 0 or 1 return false and leave ret_string as it was.
-            if (str.Length <= 1) return false;
+            // Strings too short to hold the type return false and leave ret_string as it was.
+            if (str.Length <= 5) return false;
             // The type is read from the two characters at offset 4. A mismatch also clears
             // ret_string, which makes GetErrorMsg report "No Errors".
-            if (str.Substring(1*4, 2) != "FE") {
+            if (str.Substring(1*4, 2) != "FD") {
                 ret_string = "";
                 return false;
             }
@@ -127,7 +127,8 @@ namespace ProtocolPackets {
         /// </summary>
         public void ParseASCIIString(string str) {
             ret_string = str;
-            if (str.Length <= 1) {
+            // The level and the code end at character 12.
+            if (str.Length < 12) {
                 ret_string = "";
                 InvalidTypeException ex = new InvalidTypeException(str);
                 throw ex;

@@ -861,7 +861,7 @@ namespace ProtocolPackets
 				catch(HexException exp)
 				{
 					m_node_id = 0;
-					exp.InvalidString = this.ToNode;
+					exp.InvalidString = value;
 					throw exp;
 				}
 			}
@@ -1200,7 +1200,7 @@ namespace ProtocolPackets
 		public bool IsSensor(string str)
 		{
 			// Characters 4 and 5 are the opcode, which comes after the start and length bytes.
-			if(str.Length> 1)
+			if(str.Length> 5)
 			{
 				if(str.Substring(4,2)!="FE")
 				{
@@ -1385,7 +1385,7 @@ namespace ProtocolPackets
 		/// <param name="str">The string message</param>
 		public bool IsResponse(string str)
 		{
-			if(str.Length> 1)
+			if(str.Length> 5)
 			{
 				// "FE" (sensor), "FF" (output) and "FD" are handled elsewhere. A match here clears
 				// the parsed fields and returns false.
@@ -1393,7 +1393,7 @@ namespace ProtocolPackets
 				{
 					ret_string="";
 					m_opcode = Op_Codes.CMD_NONE;
-					m_retcode = return_Codes.RC_NONE;
+					m_Ret = return_Codes.RC_NONE;
 					m_node_id = 0;
 					m_Payload_Cmd = Parameters_Attributes.NONE;
 					m_Payload_Data = "";
@@ -1538,7 +1538,7 @@ namespace ProtocolPackets
 		/// <returns></returns>
 		public bool IsOutputMsg(string str)
 		{
-			if(str.Length> 1)
+			if(str.Length> 5)
 			{
 				// Only opcode "FF" is accepted. Any other value clears the fields and returns
 				// false.
@@ -1569,7 +1569,7 @@ namespace ProtocolPackets
 			try
 			{
 				// Any failure in this block, including a string too short for the substrings, is
-				// caught below. The method shows a message box and returns without rethrowing.
+				// passed on to the caller.
 				if(str.Substring(4,2)!="FF")
 				{
 					ret_string = "";
@@ -1588,9 +1588,8 @@ namespace ProtocolPackets
 			catch(Exception)
 			{
 				// After a parse failure, the fields keep whatever was assigned before the failing
-				// step, so callers only learn of the failure from the message box.
-				MessageBox.Show("Error: Parsing Output Message.");
-				return;
+				// step, so the caller is told.
+				throw;
 			}
 		}
 

@@ -72,7 +72,8 @@ namespace ProtocolPackets
                     m_SerialPort.DiscardNull = false;
                     m_SerialPort.Open();
                     // The handler is attached after Open, so bytes that arrive before this line
-                    // raise no event.
+                    // raise no event; it is attached once, however often the port is reopened.
+                    m_SerialPort.DataReceived -= RecieveBufferEvent;
                     m_SerialPort.DataReceived += RecieveBufferEvent;
                 }
                 else

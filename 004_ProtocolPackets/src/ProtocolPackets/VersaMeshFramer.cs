@@ -63,9 +63,7 @@ namespace ProtocolPackets
                 {
                     byte[] outputstring = ToByteArray(ASCIIstr);
                     m_SerialPort.Write(outputstring, 0, outputstring.Length);
-                    // Throws if no handler is attached, and the catch below reports that as an
-                    // invalid message.
-                    DataSent(ASCIIstr, tickval);
+                    if (DataSent != null) { DataSent(ASCIIstr, tickval); }
                 }
             }
             catch
@@ -127,9 +125,9 @@ namespace ProtocolPackets
                     if (RecieveLen == 0)
                     {
                         RecieveBuffer.RemoveAt(0);
-                        // After this recursive call the code below still runs on the same buffer.
+                        // The recursive call frames what is left, so this call ends here.
                         RecieveBufferEvent(sender, e);
-
+                        return;
                     }
 
                     if ((RecieveLen + 3) > RecieveBuffer.Count)
@@ -138,8 +136,11 @@ namespace ProtocolPackets
                     }
                     else if ((byte)RecieveBuffer[(RecieveLen + 2)] != (byte)4)
                     {
+                        // Not a frame: the search starts again after its start byte, with a new length.
                         RecieveBuffer.RemoveAt(0);
+                        RecieveLen = 0;
                         RecieveBufferEvent(sender, e);
+                        return;
                     }
 
                     // Takes start, length, data and end bytes; e.g. a length of 2 takes 5 bytes as
@@ -178,7 +179,7 @@ namespace ProtocolPackets
             {
                 // Errors caused by closing the port are ignored; any other error empties the
                 // buffer and shows a message box.
-                if (err.Message != "The port is closed.")
+                if (m_SerialPort.IsOpen)
                 {
                     RecieveBuffer.Clear();
                     MessageBox.Show("Error: An error occured while reciveing serial data");
