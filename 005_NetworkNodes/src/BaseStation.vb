@@ -893,7 +893,7 @@ Public Class BaseStation
             ' set are ignored here.
             If resp.OpCode = Op_Codes.CMD_BIND And resp.OpRef = "B1" Then
                 'Stop the timeout timer.
-                MasterTimeOutTimer.Enabled = False
+                BindingTimeOutTimer.Enabled = False
                 Binding = False
                 'Add the Node to the network nodes list.
                 NetworkNodes.Add(BindingNodeID)
@@ -901,7 +901,7 @@ Public Class BaseStation
                 BindingCallback.Invoke("Binding", True)
             End If
         Catch
-            MasterTimeOutTimer.Enabled = False
+            BindingTimeOutTimer.Enabled = False
             Binding = False
             MessageBox.Show("Error1 binding node.")
 
@@ -977,6 +977,8 @@ Public Class BaseStation
                 ConfigureBridge = False
                 Exit Sub
             Case Else
+                ' Not a bridge step: the step's time-out runs again.
+                ConfigureTimeOutTimer.Enabled = True
                 Exit Sub
         End Select
         Comm.SendMessage(ConfigureBridgeInst.GetASCIIStr)
@@ -1101,9 +1103,9 @@ Public Class BaseStation
                 DutyCycleTimeOutTimer.Interval = 5000
                 DutyCycleTimeOutTimer.Enabled = True
                 Comm.SendMessage(MacroInst.GetASCIIStr)
-            Else
-                ' Any response other than the STATUS "A1" reply or the sync reply ends the
-                ' sequence as a success. The rest interval reply finishes it this way.
+            ElseIf resp.PayloadCmd = Parameters_Attributes.PAR_CYC_M_REST Then
+                ' The rest interval reply ends the sequence as a success; other responses leave
+                ' it waiting.
                 DutyCycleTimeOutTimer.Enabled = False
                 DutyCycleBaseStation = False
                 DutyCycleCallback.Invoke("Duty Cycling", True)
@@ -1146,7 +1148,8 @@ Public Class BaseStation
                 DutyCycleTimeOutTimer.Enabled = True
                 Comm.SendMessage(MacroInst.GetASCIIStr)
             Else
-                Throw New Exception("Sytem already configuring duty cycling.")
+                ' The sequence already running goes on; only this caller is told.
+                Callback.Invoke("Duty Cycling", False)
             End If
         Catch modexception As System.Exception
             DutyCycleFieldNode = False
@@ -1265,11 +1268,10 @@ Public Class BaseStation
                             MacroInst.ToNode = NodeId
                             MacroInst.OpRef = "90"
                             MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
-                            ' The payload is "0", the pin in decimal, and a mode code: "01" output
-                            ' high, "00" output low, "02" input, "04" analog, then "00". Example:
-                            ' pin 3 output high gives "030100". Pin 12 gives "0120100", one
-                            ' character longer.
-                            MacroInst.Payload = "0" & Pin & "0100"
+                            ' The payload is the pin in two decimal digits and a mode code: "01"
+                            ' output high, "00" output low, "02" input, "04" analog, then "00".
+                            ' Example: pin 3 output high gives "030100", and pin 12 "120100".
+                            MacroInst.Payload = Format(Pin, "00") & "0100"
                             GeneralIO = True
                             Comm.SendMessage(MacroInst.GetASCIIStr)
                             GeneralIOTimeOutTimer.Interval = 5000
@@ -1280,7 +1282,7 @@ Public Class BaseStation
                             MacroInst.ToNode = NodeId
                             MacroInst.OpRef = "90"
                             MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
-                            MacroInst.Payload = "0" & Pin & "0000"
+                            MacroInst.Payload = Format(Pin, "00") & "0000"
                             GeneralIO = True
                             Comm.SendMessage(MacroInst.GetASCIIStr)
                             GeneralIOTimeOutTimer.Interval = 5000
@@ -1292,7 +1294,7 @@ Public Class BaseStation
                         MacroInst.ToNode = NodeId
                         MacroInst.OpRef = "90"
                         MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
-                        MacroInst.Payload = "0" & Pin & "0200"
+                        MacroInst.Payload = Format(Pin, "00") & "0200"
                         GeneralIO = True
                         Comm.SendMessage(MacroInst.GetASCIIStr)
                         GeneralIOTimeOutTimer.Interval = 5000
@@ -1304,7 +1306,7 @@ Public Class BaseStation
                     MacroInst.ToNode = NodeId
                     MacroInst.OpRef = "90"
                     MacroInst.PayloadCmd = IO_SubCommands.IO_WRITE
-                    MacroInst.Payload = "0" & Pin & "0400"
+                    MacroInst.Payload = Format(Pin, "00") & "0400"
                     GeneralIO = True
                     Comm.SendMessage(MacroInst.GetASCIIStr)
                     GeneralIOTimeOutTimer.Interval = 5000
@@ -1318,10 +1320,9 @@ Public Class BaseStation
 
     Public Sub IOCont(ByVal resp As ProtocolPackets.Response)
         If GeneralIO Then
-            ' The shared IO timer stops on any response while GeneralIO is set. Only OpRef "90"
-            ' completes the write.
-            GeneralIOTimeOutTimer.Enabled = False
+            ' Only OpRef "90" completes the write and stops the shared IO timer.
             If resp.OpRef = "90" Then
+                GeneralIOTimeOutTimer.Enabled = False
                 GeneralIOCallback.Invoke("General IO", True)
                 GeneralIO = False
             End If
@@ -1360,7 +1361,7 @@ Public Class BaseStation
     End Sub
 
     Public Sub ReadIOCont(ByVal resp As ProtocolPackets.Response)
-        If resp.OpCode = Op_Codes.CMD_IO And MacroInst.OpRef = "87" Then
+        If resp.OpCode = Op_Codes.CMD_IO And resp.OpRef = "87" Then
             GeneralIOTimeOutTimer.Enabled = False
             ReadingIO = False
             ' A first character that is not numeric makes CDbl throw, which ends in the message
@@ -1494,6 +1495,7 @@ Public Class BaseStation
     Public Sub StopEdgeDetect(ByVal NodeId As String, ByVal callback As MacroCallback)
         Try
             If EdgeDetect = False Then
+                EdgeDetectCallback = callback
                 MacroInst.OpCode = Op_Codes.CMD_IO
                 MacroInst.OpRef = "A5"
                 MacroInst.Payload = "000001"

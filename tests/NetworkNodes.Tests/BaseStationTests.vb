@@ -96,17 +96,26 @@ Public Class BaseStationTests
             Station.ConfigureIO("0002", 4, "ana", "", "in", AddressOf Done.Record)
             Device.Converse(Station.Comm, Frame("0B900002" & "01" & "040400"), Frame("0B90000002" & "01"))
 
+            ' A reply to another request is neither the read's nor the write's.
             Station.ReadIO("0002", "03", "ana", OnRead)
-            Device.Converse(Station.Comm, Frame("0B870002" & "02" & "02030000"), Frame("0B87000002" & "02" & "203412"))
+            Assert.Equal(Frame("0B870002" & "02" & "02030000"), Device.ReadFrame())
+            Device.Answer(Station.Comm, Frame("0B90000002" & "01" & "030100"))
+            Device.Answer(Station.Comm, Frame("0B87000002" & "02" & "203412"))
             Station.ReadIO("0002", "03", "dig", OnRead)
             Device.Converse(Station.Comm, Frame("0B870002" & "00" & "00030000"), Frame("0B87000002" & "00" & "030100"))
             Assert.Equal({"0002 ana True 1234", "0002 dig True 01"}, Reads)
 
             Station.StartEdgeDetect(BaseStation.RisingFalling.RisingEdge, "0002", AddressOf Done.Record)
             Device.Converse(Station.Comm, Frame("0BA50002" & "05" & "010000"), Frame("0BA5000002" & "05"))
-            Station.StopEdgeDetect("0002", AddressOf Done.Record)
+            Dim Stopped As New Callbacks
+            Station.StopEdgeDetect("0002", AddressOf Stopped.Record)
             Device.Converse(Station.Comm, Frame("0BA50002" & "06" & "000001"), Frame("0BA5000002" & "06"))
-            Assert.Equal({"General IO:True", "General IO:True", "Edge Detect:True", "Edge Detect:True"}, Done.WaitFor(4))
+            Assert.Equal({"Edge Detect:True"}, Stopped.WaitFor(1))
+
+            Station.ConfigureIO("0002", 3, "dig", "low", "out", AddressOf Done.Record)
+            Device.Converse(Station.Comm, Frame("0B900002" & "01" & "030000"), Frame("0B87000002" & "02" & "203412"))
+            Shorten(Station, "GeneralIOTimeOutTimer")
+            Assert.Equal({"General IO:True", "General IO:True", "Edge Detect:True", "General IO:False"}, Done.WaitFor(4))
         End Sub)
     End Sub
 
@@ -118,9 +127,17 @@ Public Class BaseStationTests
             Station.ConfigureBaseStationSleepCycle("1F", Sync, AddressOf Done.Record)
             Device.Converse(Station.Comm,
                 Frame("02A100011E" & "0000"), Frame("02A1000001" & "1E"),
-                Frame("0280000120" & "3C00"), Frame("0280000001" & "20"),
-                Frame("0280000121" & "1F000000"), Frame("0280000001" & "21"))
+                Frame("0280000120" & "3C00"), Frame("0280000001" & "20"))
+            ' A reply to another request does not end the chain.
+            Assert.Equal(Frame("0280000121" & "1F000000"), Device.ReadFrame())
+            Device.Answer(Station.Comm, Frame("0A8100000512345678"))
+            Assert.Empty(Done.Calls)
+            Device.Answer(Station.Comm, Frame("0280000001" & "21"))
             Station.ConfigureFieldNodeSleepCycle("0002", "0A", BaseStation.DutyCycleSleepLevels.DeepSleep, AddressOf Done.Record)
+            ' A second request while one runs is refused to its own caller; the first goes on.
+            Dim Busy As New Callbacks
+            Station.ConfigureFieldNodeSleepCycle("0003", "0A", BaseStation.DutyCycleSleepLevels.DeepSleep, AddressOf Busy.Record)
+            Assert.Equal({"Duty Cycling:False"}, Busy.Calls)
             Device.Converse(Station.Comm,
                 Frame("019300021E"), Frame("0193000002" & "1E" & "0207"),
                 Frame("029400021E" & "0007"), Frame("0294000002" & "1E"),
@@ -165,6 +182,13 @@ Public Class BaseStationTests
                 Frame("0280000228" & "01"), Frame("0280000002" & "28"),
                 Frame("0280000229" & "01"), Frame("0280000002" & "29"))
             Assert.Equal({"Configure Bridge:True"}, Done.WaitFor(1))
+
+            ' A reply to another request leaves the step's time-out running.
+            Station.SetAsBridge("0002", AddressOf Done.Record)
+            Device.ReadFrame()
+            Device.Answer(Station.Comm, Frame("0A8100000512345678"))
+            Shorten(Station, "ConfigureTimeOutTimer")
+            Assert.Equal({"Configure Bridge:True", "Configure Bridge:False"}, Done.WaitFor(2))
         End Sub)
     End Sub
 End Class
