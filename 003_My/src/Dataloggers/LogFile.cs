@@ -70,6 +70,8 @@ namespace Dataloggers
         {
             try
             {
+                // A file still open is closed first, so its writer is flushed and let go.
+                Close();
                 DataFileName = FileName;
                 RecordsWritten = 0;
                 Writer = new System.IO.StreamWriter(FileName, true);
