@@ -1,3 +1,4 @@
+using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
@@ -52,7 +53,7 @@ public class FennezaTests {
             var gateway = new FennezaGateway(IPAddress.Loopback, ((IPEndPoint)listener.LocalEndpoint).Port);
             var errors = new System.Collections.Generic.List<string>();
             gateway.PacketError += (sender, str) => errors.Add(str);
-            var payloads = new System.Collections.Concurrent.BlockingCollection<string>();
+            var packets = new System.Collections.Concurrent.BlockingCollection<FennezaPacket>();
             using (TcpClient peer = listener.AcceptTcpClient())
             {
                 NetworkStream stream = peer.GetStream();
@@ -63,8 +64,8 @@ public class FennezaTests {
                 // A packet before any handler is attached is passed over.
                 stream.Write(first, 0, first.Length);
                 Thread.Sleep(300);
-                // A handler slower than the wire still sees its own packet.
-                gateway.DataAvaliable += (packet, tick) => { Thread.Sleep(200); payloads.Add(packet.Payload); };
+                // A handler that keeps the packet to show it later, as a window does, keeps its own.
+                gateway.DataAvaliable += (packet, tick) => packets.Add(packet);
 
                 // A header cut in two segments.
                 stream.Write(second, 0, 5);
@@ -72,16 +73,16 @@ public class FennezaTests {
                 Thread.Sleep(200);
                 stream.Write(second, 5, second.Length - 5);
                 stream.Write(third, 0, third.Length);
-                string got;
-                Assert.True(payloads.TryTake(out got, 5000));
-                Assert.Equal("2222", got);
-                Assert.True(payloads.TryTake(out got, 5000));
-                Assert.Equal("33", got);
+                // Handlers run on I/O threads, so the two may come in either order.
+                FennezaPacket got, other;
+                Assert.True(packets.TryTake(out got, 5000));
+                Assert.True(packets.TryTake(out other, 5000));
+                Assert.Equal(new[] { "2222", "33" }, new[] { got.Payload, other.Payload }.OrderBy(p => p));
             }
             // The far end's close ends the read loop: nothing more is parsed or reported.
             Thread.Sleep(300);
             Assert.Empty(errors);
-            Assert.Equal(0, payloads.Count);
+            Assert.Equal(0, packets.Count);
             gateway.Close();
         } finally {
             listener.Stop();
