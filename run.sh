@@ -7,4 +7,4 @@ set -e
 here="$(cd "$(dirname "$0")" && pwd)"
 dotnet build "$here/VersaMeshDemo.slnx" -nologo -v q >/dev/null
 export MONO_IOMAP=all FONTCONFIG_FILE="$here/stubs/fonts/fonts.conf"
-LD_PRELOAD="$(bash "$here/stubs/serial/start.sh" --lib)" exec mono "$here/001_VersaMeshDemo/src/bin/Debug/VersaMeshDemo.exe" "$@"
+LD_PRELOAD="$(bash "$here/stubs/serial/start.sh" --lib)" exec mono "$here/src/VersaMeshDemo/bin/Debug/VersaMeshDemo.exe" "$@"
