@@ -1,7 +1,6 @@
 Option Explicit On 
 
 Imports NetworkNodes
-Imports GenesisTestMessages
 Imports ProtocolPackets
 Imports System.IO.Ports
 

@@ -8,9 +8,6 @@ Imports System.String
 Imports System.math
 Imports VB = Microsoft.VisualBasic
 
-Imports RTools_NET.Util
-Imports NetworkObjects
-Imports GenesisTestMessages
 Imports System.Windows.Forms
 
 

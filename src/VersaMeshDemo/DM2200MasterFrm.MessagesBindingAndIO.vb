@@ -1,11 +1,3 @@
-Imports GenNetworkPackets
-
-Imports GenTestMessages
-
-Imports BaseLib.Util
-
-
-
 Partial Public Class DM2200MasterFrm
     Inherits System.Windows.Forms.Form
 

@@ -2,10 +2,8 @@ Option Strict Off
 Option Explicit On
 
 Imports NetworkNodes
-Imports NetworkNodes.Devices
 Imports NetworkNodes.BaseStation
 Imports NetworkNodes.DataLinkNode
-Imports NetworkNodes.Messages
 Imports System.IO.StringReader
 Imports System.IO.StringWriter
 Partial Public Class DM2200MasterFrm
