@@ -106,7 +106,7 @@ namespace Dataloggers
             if (RecordsWritten == 10000000L)
             {
                 MessageBox.Show("The max number of records (10,000,000) has been exceeded. Datalogging will be stopped.", "Max Records", MessageBoxButtons.OK, MessageBoxIcon.Information);
-                RecordsWritten = checked(RecordsWritten + 1);
+                RecordsWritten++;
                 return;
             }
             // The equality case returns above, so in practice this admits counts below ten
@@ -118,7 +118,7 @@ namespace Dataloggers
                     // Fields are joined unquoted, so a value containing a comma adds extra columns
                     // to the line.
                     Writer.WriteLine(DateAndTime.Now.ToString() + "," + MsgType + "," + NodeId + "," + str);
-                    RecordsWritten = checked(RecordsWritten + 1);
+                    RecordsWritten++;
                 }
                 catch (System.IO.IOException ex)
                 {

@@ -115,7 +115,7 @@ namespace ProtocolPackets {
             if (str.Length <= 5) return false;
             // The type is read from the two characters at offset 4. A mismatch also clears
             // ret_string, which makes GetErrorMsg report "No Errors".
-            if (str.Substring(1*4, 2) != "FD") {
+            if (str.Substring(4, 2) != "FD") {
                 ret_string = "";
                 return false;
             }
@@ -130,25 +130,22 @@ namespace ProtocolPackets {
             // The level and the code end at character 12.
             if (str.Length < 12) {
                 ret_string = "";
-                InvalidTypeException ex = new InvalidTypeException(str);
-                throw ex;
+                throw new InvalidTypeException(str);
             }
-            if (str.Substring(1*4, 2) != "FD") {
+            if (str.Substring(4, 2) != "FD") {
                 ret_string = "";
-                InvalidTypeException ex = new InvalidTypeException(str);
-                throw ex;
+                throw new InvalidTypeException(str);
             }
             // This rejection leaves ret_string set to the input, unlike the two checks above.
             if (str.Length > 14) {
-                InvalidTypeException ex = new InvalidTypeException(str);
-                throw ex;
+                throw new InvalidTypeException(str);
             }
 
             ret_string = str;
             // Example: characters 6-7 "02" and 8-11 "1000" give Fatal_Err, reported as "Fatal
             // Error:Net Busy".
-            Level_Area = Convert_HexToDiagnosticLevel(str.Substring(3*2, 2));
-            Info_Val = str.Substring(4*2, 4);
+            Level_Area = Convert_HexToDiagnosticLevel(str.Substring(6, 2));
+            Info_Val = str.Substring(8, 4);
         }
 
         public string GetASCIIStr {

@@ -1,5 +1,4 @@
 using System;
-using System.Windows.Forms;
 
 namespace ProtocolPackets
 {
@@ -35,7 +34,6 @@ namespace ProtocolPackets
 			string input;
 			int interger = 0;
 			byte temp_val = 0;
-			byte converted_val = 0;
 
 			// Each character is one hex digit weighted by 16 to the power of its distance from the
 			// right end. For example, "1A" gives 1*16 + 10 = 26. An empty string runs no
@@ -47,10 +45,9 @@ namespace ProtocolPackets
 				try
 				{
 					HexStr_Byte(input, ref temp_val);	
-					converted_val = temp_val;
 					// Math.Pow returns a double, so the weight is cast back to int before it is
 					// multiplied by the digit.
-					interger = interger + (int)(Math.Pow(16,(Hex.Length-i-1))) * converted_val;
+					interger = interger + (int)(Math.Pow(16,(Hex.Length-i-1))) * temp_val;
 					// value is updated after every digit, so it always holds the total of the
 					// digits read so far.
 					value = interger;
@@ -75,8 +72,7 @@ namespace ProtocolPackets
 		{
 			// Starting from the caller's current value means an empty string leaves that value
 			// unchanged.
-			int temp_val;
-			temp_val = (int)value;
+			int temp_val = value;
 
 			try
 			{	
@@ -101,8 +97,7 @@ namespace ProtocolPackets
 		{
 			// Starting from the caller's current value means an empty string leaves that value
 			// unchanged.
-			int temp_val;
-			temp_val = (int)value;
+			int temp_val = value;
 
 			try
 			{	
@@ -183,8 +178,6 @@ namespace ProtocolPackets
 		/// <param name="Output">byte passed to function</param>
 		private void HexStr_Byte(string Input, ref byte Output)
 		{
-			HexException Hex_Exception;
-
 			// Both upper- and lowercase digits are accepted here. Any other input, including a
 			// string longer than one character, throws a HexException that carries the input.
 			switch (Input)
@@ -278,8 +271,7 @@ namespace ProtocolPackets
 					break;
 
 				default:
-					Hex_Exception = new HexException(Input);						
-					throw Hex_Exception;
+					throw new HexException(Input);
 			}
 		}
 
@@ -836,12 +828,7 @@ namespace ProtocolPackets
 			}
 			get
 			{
-				string temp;
-				// For a byte, GetHashCode returns the value itself, so this formats m_opref as two
-				// hex digits.
-				temp = this.ConvertInttoHexStr((byte)(m_opref.GetHashCode()));
-
-				return temp;
+				return this.ConvertInttoHexStr(m_opref);
 			}
 		}
 
@@ -867,12 +854,9 @@ namespace ProtocolPackets
 			}
 			get
 			{
-				string temp;
 				// Always gives 4 hex digits, which is the width that GetASCIIStr writes for the
 				// node field.
-				temp = this.ConvertInttoHexStr(m_node_id);
-
-				return temp;
+				return this.ConvertInttoHexStr(m_node_id);
 			}
 		}
 
@@ -906,7 +890,7 @@ namespace ProtocolPackets
 				if(value.Length%2 !=0)
 					m_Payload_Data = ("0"+value).ToUpper();
 				else
-					m_Payload_Data = ((String)value).ToUpper();
+					m_Payload_Data = value.ToUpper();
 			}
 		}
 		
@@ -945,20 +929,17 @@ namespace ProtocolPackets
 		/// <returns>a string representing the entire message in character format</returns>
 		public string GetASCIIStr()
 		{
-			string returnval = "";
 			// Field order: start, length, opcode, reference, node, optional key, payload, end.
 			// Parsers on both ends rely on these fixed offsets.
-			returnval = ConvertInttoHexStr((byte)startbyte);
+			string returnval = ConvertInttoHexStr(startbyte);
 			returnval = returnval + this.Calculate_Len();
-			// GetHashCode on an enum returns its underlying value, so this writes the opcode
-			// number as two hex digits.
-			returnval = returnval + this.ConvertInttoHexStr((byte)(((Op_Codes)m_opcode).GetHashCode()));
+			returnval = returnval + this.ConvertInttoHexStr((byte)m_opcode);
 			returnval = returnval + this.OpRef;
 			returnval = returnval + this.ToNode;
 			// This condition has to stay in step with the key-byte counting in Calculate_Len, or
 			// the length byte will not match the text.
 			if((m_opcode == Op_Codes.CMD_IO)||(m_Payload_Cmd != Parameters_Attributes.NONE))
-					returnval = returnval + this.ConvertInttoHexStr((byte)(((Parameters_Attributes)m_Payload_Cmd).GetHashCode()));
+					returnval = returnval + this.ConvertInttoHexStr((byte)m_Payload_Cmd);
 			returnval = returnval + m_Payload_Data;			
 			returnval = returnval + this.ConvertInttoHexStr(endbyte);
 
@@ -1025,11 +1006,10 @@ namespace ProtocolPackets
 		/// <returns></returns>
 		public string getCmdStr()
 		{
-			string returnval = "";
-			returnval = ConvertInttoHexStr((byte)startbyte);
+			string returnval = ConvertInttoHexStr(startbyte);
 			// A fixed length of 9 is written here, whatever the field contents are.
 			returnval = returnval + ConvertInttoHexStr(m_lenght);
-			returnval = returnval + ConvertInttoHexStr((byte)(((Op_Codes)m_opcode).GetHashCode()));
+			returnval = returnval + ConvertInttoHexStr((byte)m_opcode);
 			returnval = returnval + revision;
 			// The int overload writes the ESN as 8 hex digits in the order it is stored in memory.
 			returnval = returnval + this.ConvertInttoHexStr(m_ESN);	
@@ -1058,7 +1038,7 @@ namespace ProtocolPackets
 				{
 					// The four byte pairs are reversed before conversion. For example, "12345678"
 					// is stored as 0x78563412.
-					value = ((String)value.Substring(6,2)).ToUpper() + ((String)value.Substring(4,2)).ToUpper() + ((String)value.Substring(2,2)).ToUpper() + ((String)value.Substring(0,2)).ToUpper();
+					value = value.Substring(6,2).ToUpper() + value.Substring(4,2).ToUpper() + value.Substring(2,2).ToUpper() + value.Substring(0,2).ToUpper();
 
 					try
 					{
@@ -1078,18 +1058,16 @@ namespace ProtocolPackets
 			}			
 			get
 			{
-				string tempstr;
 				// ToString("X") gives no more than 8 digits for an int, so after padding the text
 				// is always exactly 8 characters.
-				tempstr = m_ESN.ToString("X");
+				string tempstr = m_ESN.ToString("X");
 				
 				if(tempstr.Length<=8)
 					tempstr = tempstr.PadLeft(8,'0');
 
 				// The pairs are reversed again, so a value set through ESN reads back in its
 				// original order. For example, 0x78563412 reads back as "12345678".
-				string returnstr = tempstr.Substring(6,2) + tempstr.Substring(4,2) + tempstr.Substring(2,2) + tempstr.Substring(0,2);
-				return returnstr;
+				return tempstr.Substring(6,2) + tempstr.Substring(4,2) + tempstr.Substring(2,2) + tempstr.Substring(0,2);
 			}
 		}
 
@@ -1106,7 +1084,7 @@ namespace ProtocolPackets
 				{
 					try
 					{
-						this.ConvertHexStrToInt((String)(value.ToUpper()),ref m_RSSI);
+						this.ConvertHexStrToInt(value.ToUpper(),ref m_RSSI);
 					}
 					catch(HexException exp)
 					{
@@ -1137,7 +1115,7 @@ namespace ProtocolPackets
 		{			
 			// Any bit shared between Status and the flag counts as set, so a flag value with
 			// several bits matches if even one of them is set.
-			if((Status & ((byte)(((SensorStatus)stat).GetHashCode())))==0)
+			if((Status & (byte)stat)==0)
 				return false;
 			return true;
 		}
@@ -1150,9 +1128,9 @@ namespace ProtocolPackets
 		{
 			// The flag is added only when none of its bits are set, so the addition cannot carry
 			// into other bits and acts like a bitwise OR for single-bit flags.
-			if((Status & ((byte)(((SensorStatus)stat).GetHashCode())))==0)
+			if((Status & (byte)stat)==0)
 			{
-				Status = (byte)(m_Status + ((byte)(((SensorStatus)stat).GetHashCode())));
+				Status = (byte)(m_Status + (byte)stat);
 			}
 		}
 
@@ -1164,9 +1142,9 @@ namespace ProtocolPackets
 		{
 			// The flag is subtracted only when its bit is present, so for single-bit flags this
 			// clears just that bit and cannot underflow.
-			if((Status & ((byte)(((SensorStatus)stat).GetHashCode())))!=0)
+			if((Status & (byte)stat)!=0)
 			{
-				Status -= (byte)(((SensorStatus)stat).GetHashCode());				
+				Status -= (byte)stat;				
 			}
 		}
 
@@ -1232,15 +1210,13 @@ namespace ProtocolPackets
 			// A sensor report is exactly 12 bytes, which is 24 hex characters.
 			if(str.Length!=24)
 			{
-				InvalidTypeException Invalid_Type = new InvalidTypeException(str);
-				throw Invalid_Type;
+				throw new InvalidTypeException(str);
 			}
 			// Characters 4 and 5 must be the sensor opcode "FE". Otherwise the message is
 			// rejected, and m_ret_string is left empty.
 			if(str.Substring(4,2)!="FE")
 			{
-				InvalidTypeException Invalid_Type = new InvalidTypeException(str);
-				throw Invalid_Type;
+				throw new InvalidTypeException(str);
 			}
 
 			m_ret_string = str;
@@ -1331,7 +1307,7 @@ namespace ProtocolPackets
 			get
 			{
 				// The reference is written as two hex digits.
-				return this.ConvertInttoHexStr(((byte)(m_opref)));
+				return this.ConvertInttoHexStr(m_opref);
 			}
 		}
 
@@ -1353,7 +1329,7 @@ namespace ProtocolPackets
 		{
 			get
 			{
-				return this.ConvertInttoHexStr((ushort)(m_node_id));
+				return this.ConvertInttoHexStr(m_node_id);
 			}
 		}
 
@@ -1420,9 +1396,9 @@ namespace ProtocolPackets
 				// Layout: 0-1 start, 2-3 length, 4-5 opcode, 6-7 reference, 8-9 return code, 10-13
 				// node, then the payload, then the last two characters as the end byte.
 				ret_string = str;
-				m_opcode = (Op_Codes)Convert_HexToOp_Codes(str.Substring(4,2));
+				m_opcode = Convert_HexToOp_Codes(str.Substring(4,2));
 				this.ConvertHexStrToInt(str.Substring(6,2),ref m_opref);
-				m_Ret = (return_Codes)Convert_HexToreturn_Codes(str.Substring(8,2));
+				m_Ret = Convert_HexToreturn_Codes(str.Substring(8,2));
 				this.ConvertHexStrToInt(str.Substring(10,4),ref m_node_id);
 				// The payload is everything between the node field and the end byte. For example,
 				// a 20-character string gives a 4-character payload starting at index 14.
@@ -1452,8 +1428,7 @@ namespace ProtocolPackets
 			{
 				// Opcodes that IsResponse rejects throw, after that call has already cleared the
 				// fields.
-				InvalidTypeException ex = new InvalidTypeException(str);
-				throw ex;
+				throw new InvalidTypeException(str);
 			}
 		}
 
@@ -1566,31 +1541,21 @@ namespace ProtocolPackets
 		/// <param name="str">The message in ASCII form</param>
 		public void ParseASCIIString(string str) 
 		{
-			try
+			// Any failure here, including a string too short for the substrings, is passed on to
+			// the caller, and the fields keep whatever was assigned before the failing step.
+			if(str.Substring(4,2)!="FF")
 			{
-				// Any failure in this block, including a string too short for the substrings, is
-				// passed on to the caller.
-				if(str.Substring(4,2)!="FF")
-				{
-					ret_string = "";
-					InvalidTypeException Invalid_Type = new InvalidTypeException(str);
-					throw Invalid_Type;
-				}
+				ret_string = "";
+				throw new InvalidTypeException(str);
+			}
 
-				ret_string = str;
-				m_opcode = Op_Codes.CMD_OUTPUT;
-				// Characters 6 and 7 carry the output type. Unknown values become MSG_NONE.
-				m_type = (OutputType)Convert_HexToOutputType(str.Substring(6,2));
-				// The status text runs from index 8 up to the two-character end byte. For example,
-				// a 14-character string yields 4 characters of status.
-				m_Payload_Data = str.Substring(8,str.Length-10);
-			}
-			catch(Exception)
-			{
-				// After a parse failure, the fields keep whatever was assigned before the failing
-				// step, so the caller is told.
-				throw;
-			}
+			ret_string = str;
+			m_opcode = Op_Codes.CMD_OUTPUT;
+			// Characters 6 and 7 carry the output type. Unknown values become MSG_NONE.
+			m_type = Convert_HexToOutputType(str.Substring(6,2));
+			// The status text runs from index 8 up to the two-character end byte. For example,
+			// a 14-character string yields 4 characters of status.
+			m_Payload_Data = str.Substring(8,str.Length-10);
 		}
 
 		/// <summary>

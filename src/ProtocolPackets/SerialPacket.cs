@@ -114,8 +114,7 @@ namespace ProtocolPackets
 
                 for (short i = 0; i < (str.Length / 2); i++)
                 {
-                    byte temp = (byte)((CharToValue(str.Substring(i * 2, 1)) * 16) + (CharToValue(str.Substring(i * 2 + 1, 1))));
-                    outByte[i] = temp;
+                    outByte[i] = (byte)((CharToValue(str.Substring(i * 2, 1)) * 16) + (CharToValue(str.Substring(i * 2 + 1, 1))));
                 }
                 return outByte;
             }

@@ -134,7 +134,7 @@ namespace ProtocolPackets
                     {
                         return;
                     }
-                    else if ((byte)RecieveBuffer[(RecieveLen + 2)] != (byte)4)
+                    else if ((byte)RecieveBuffer[(RecieveLen + 2)] != 4)
                     {
                         // Not a frame: the search starts again after its start byte, with a new length.
                         RecieveBuffer.RemoveAt(0);

@@ -52,17 +52,17 @@ namespace Fenneza
 
         public FennezaPacket Copy()
         {
-            FennezaPacket TempSys = new FennezaPacket();
-            TempSys.mPacketType  = mPacketType;
-            TempSys.mPayload = mPayload;
-            TempSys.mTimeStampS = mTimeStampS;
-            TempSys.mTimeStampmS = mTimeStampmS;
-            TempSys.mPacketOption = mPacketOption;
-            TempSys.OptionSet = OptionSet;
-            TempSys.TypeSet = TypeSet;
-            TempSys.mlength = mlength;
-            TempSys.PayloadIsASCII = PayloadIsASCII;
-            return TempSys;
+            FennezaPacket copy = new FennezaPacket();
+            copy.mPacketType  = mPacketType;
+            copy.mPayload = mPayload;
+            copy.mTimeStampS = mTimeStampS;
+            copy.mTimeStampmS = mTimeStampmS;
+            copy.mPacketOption = mPacketOption;
+            copy.OptionSet = OptionSet;
+            copy.TypeSet = TypeSet;
+            copy.mlength = mlength;
+            copy.PayloadIsASCII = PayloadIsASCII;
+            return copy;
 
         }
         ///<summary>
@@ -188,10 +188,10 @@ namespace Fenneza
 
 
                     //next byte[0] - type field
-                    outpacket[0] = (byte)mPacketType.GetHashCode();
+                    outpacket[0] = (byte)mPacketType;
 
                     //next byte[1] - option field
-                    outpacket[1] = (byte)mPacketOption.GetHashCode();
+                    outpacket[1] = (byte)mPacketOption;
 
                     //next byte[2-3] - packet length field
                     //already done above
@@ -223,12 +223,10 @@ namespace Fenneza
 
         public override string ToString()
         {
-            string tempstr = "";
-
             // Timestamps are shown with at least 4 hex digits; larger values print wider, so the
             // field width is not fixed.
-            tempstr = (mPacketType.GetHashCode()).ToString("X2");
-            tempstr += (mPacketOption.GetHashCode()).ToString("X2");
+            string tempstr = ((byte)mPacketType).ToString("X2");
+            tempstr += ((byte)mPacketOption).ToString("X2");
             tempstr += TimeStampS.ToString("X4");
             tempstr += TimeStampmS.ToString("X4");
             tempstr += Payload;
@@ -241,9 +239,8 @@ namespace Fenneza
 
             try
             {
-                string tempstr = "";
-                tempstr = (mPacketType.GetHashCode()).ToString("X2");
-                tempstr += (mPacketOption.GetHashCode()).ToString("X2");
+                string tempstr = ((byte)mPacketType).ToString("X2");
+                tempstr += ((byte)mPacketOption).ToString("X2");
                 // This is the character count of the payload, not the byte count written by
                 // ToByteArray in hex mode.
                 tempstr += Payload.Length.ToString("X4");
@@ -272,7 +269,6 @@ namespace Fenneza
             // An empty payload gives an empty string with no framing bytes at all.
             if (mPayload == "")
             {
-                mPayload = "";
                 return "";
             }
             else
@@ -356,7 +352,7 @@ namespace Fenneza
         /// </summary>
         protected void ConvertHexStrToInt(string Hex, ref byte value)
         {
-            int tempval = (int)value;
+            int tempval = value;
             ConvertHexStrToInt(Hex, ref tempval);
             value = (byte)tempval;
         }
@@ -366,112 +362,112 @@ namespace Fenneza
 
             switch (Input)
             {
-                case "0": //CASE "0"
+                case "0":
                     {
                         Output = 0;
                         break;
                     }
-                case "1": //CASE "1"
+                case "1":
                     {
                         Output = 1;
                         break;
                     }
-                case "2": //CASE "2"
+                case "2":
                     {
                         Output = 2;
                         break;
                     }
-                case "3": //CASE "3"
+                case "3":
                     {
                         Output = 3;
                         break;
                     }
-                case "4": //CASE "4"
+                case "4":
                     {
                         Output = 4;
                         break;
                     }
-                case "5": //CASE "5"
+                case "5":
                     {
                         Output = 5;
                         break;
                     }
-                case "6": //CASE "6"
+                case "6":
                     {
                         Output = 6;
                         break;
                     }
-                case "7": //CASE "7"
+                case "7":
                     {
                         Output = 7;
                         break;
                     }
-                case "8": //CASE "8"
+                case "8":
                     {
                         Output = 8;
                         break;
                     }
-                case "9": //CASE "9"
+                case "9":
                     {
                         Output = 9;
                         break;
                     }
-                case "A": //CASE "A"
+                case "A":
                     {
                         Output = 10;
                         break;
                     }
-                case "a": //CASE "a"
+                case "a":
                     {
                         Output = 10;
                         break;
                     }
-                case "B": //CASE "B"
+                case "B":
                     {
                         Output = 11;
                         break;
                     }
-                case "b": //CASE "b"
+                case "b":
                     {
                         Output = 11;
                         break;
                     }
-                case "C": //CASE "C"
+                case "C":
                     {
                         Output = 12;
                         break;
                     }
-                case "c": //CASE "c"
+                case "c":
                     {
                         Output = 12;
                         break;
                     }
-                case "D": //CASE "D"
+                case "D":
                     {
                         Output = 13;
                         break;
                     }
-                case "d": //CASE "d"
+                case "d":
                     {
                         Output = 13;
                         break;
                     }
-                case "E": //CASE "E"
+                case "E":
                     {
                         Output = 14;
                         break;
                     }
-                case "e": //CASE "e"
+                case "e":
                     {
                         Output = 14;
                         break;
                     }
-                case "F": //CASE "F"
+                case "F":
                     {
                         Output = 15;
                         break;
                     }
-                case "f": //CASE "f"
+                case "f":
                     {
                         Output = 15;
                         break;
