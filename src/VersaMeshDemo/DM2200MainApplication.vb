@@ -171,12 +171,11 @@ Partial Public Class DM2200MainApplication
 
     Private Sub Mnu_Manual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Manual.Click
         Dim Dev As New USB_SiLabs.USB_DataClass
-        Dim returnvalue As Byte
 
         Try
             ' The port list is read before Getnext walks through it. Any exception ends the
             ' listing without a message.
-            returnvalue = Me.USBNotifier.GetCurrentPorts
+            Me.USBNotifier.GetCurrentPorts()
             While Me.USBNotifier.Getnext(Dev)
                 MessageBox.Show("Comm Port:" & Dev.CommPort)
             End While
@@ -199,12 +198,12 @@ Partial Public Class DM2200MainApplication
         If Me.DB.LogFileAvaliable Then
             ' New windows read this flag, so nodes opened after this also start with logging on.
             Me.AllLoggingOn = True
-            Dim port As BridgeFrm
-            Dim sniffPort As SnifferFrm
+            Dim bridge As BridgeFrm
+            Dim sniffer As SnifferFrm
             Try
-                For Each port In Me.BridgeFrmList
-                    port.Node.LogMessages = True
-                    port.Cmd_MsgLogOn.Text = "End Logging"
+                For Each bridge In Me.BridgeFrmList
+                    bridge.Node.LogMessages = True
+                    bridge.Cmd_MsgLogOn.Text = "End Logging"
                 Next
             Catch
             End Try
@@ -221,9 +220,9 @@ Partial Public Class DM2200MainApplication
             '      and was used only for separate sniffer node
             '      logging. Now duplicated with the variable AllLogging
             Try
-                For Each sniffPort In Me.SnifferFrmList
-                    sniffPort.Node.LogMessages = True
-                    sniffPort.Cmd_MsgLogOn.Text = "End Logging"
+                For Each sniffer In Me.SnifferFrmList
+                    sniffer.Node.LogMessages = True
+                    sniffer.Cmd_MsgLogOn.Text = "End Logging"
 
                 Next
             Catch
@@ -236,12 +235,12 @@ Partial Public Class DM2200MainApplication
     Private Sub Mnu_LoggingOff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_LoggingOff.Click
         If Me.DB.LogFileAvaliable Then
             Me.AllLoggingOn = False
-            Dim port As BridgeFrm
-            Dim sniffPort As SnifferFrm
+            Dim bridge As BridgeFrm
+            Dim sniffer As SnifferFrm
             Try
-                For Each port In Me.BridgeFrmList
-                    port.Cmd_MsgLogOn.Text = "Log Messages"
-                    port.Node.LogMessages = False
+                For Each bridge In Me.BridgeFrmList
+                    bridge.Cmd_MsgLogOn.Text = "Log Messages"
+                    bridge.Node.LogMessages = False
                 Next
             Catch
             End Try
@@ -251,9 +250,9 @@ Partial Public Class DM2200MainApplication
             Catch
             End Try
             Try
-                For Each sniffPort In Me.SnifferFrmList
-                    sniffPort.Node.LogMessages = False
-                    sniffPort.Cmd_MsgLogOn.Text = "Log Messages"
+                For Each sniffer In Me.SnifferFrmList
+                    sniffer.Node.LogMessages = False
+                    sniffer.Cmd_MsgLogOn.Text = "Log Messages"
 
                 Next
             Catch

@@ -485,7 +485,7 @@ Partial Public Class DM2200MasterFrm
             ' The callback may arrive off the UI thread, so the cursor work is marshalled with
             ' BeginInvoke.
             If Me.InvokeRequired Then
-                Dim MyDeligate As New Callback2(AddressOf UnLockCursor)
+                Dim MyDeligate As New NoArgumentCallback(AddressOf UnLockCursor)
                 Me.BeginInvoke(MyDeligate)
             Else
                 UnLockCursor()
@@ -498,7 +498,7 @@ Partial Public Class DM2200MasterFrm
             If Me.InvokeRequired Then
                 ' Success runs FinishedBinding on the UI thread, which also resets the node
                 ' list.
-                Dim MyDeligate As New Callback2(AddressOf FinishedBinding)
+                Dim MyDeligate As New NoArgumentCallback(AddressOf FinishedBinding)
                 Me.BeginInvoke(MyDeligate)
 
             Else
@@ -800,7 +800,7 @@ Partial Public Class DM2200MasterFrm
         ' The read result may arrive off the UI thread, so the update is queued with
         ' BeginInvoke.
         If Me.InvokeRequired Then
-            Dim d As New Callback5(AddressOf IOReadCont)
+            Dim d As New IOReadContCallback(AddressOf IOReadCont)
             Me.BeginInvoke(d, New Object() {NodeID, Pin, AnaOrDig, Pass, value})
         Else
             IOReadCont(NodeID, Pin, AnaOrDig, Pass, value)

@@ -279,7 +279,7 @@ Partial Public Class DM2200MasterFrm
         ' The macro callback can arrive on a non-UI thread, so the label update is posted to the
         ' form's thread.
         If Me.InvokeRequired Then
-            Dim d As New Callback4(AddressOf UpdateWarningaArea)
+            Dim d As New WarningAreaCallback(AddressOf UpdateWarningaArea)
             Me.BeginInvoke(d, New Object() {"", False})
         Else
             UpdateWarningaArea("", False)
@@ -298,7 +298,7 @@ Partial Public Class DM2200MasterFrm
         Try
             Dim observer As NetworkNodes.DataLinkNode.MacroCallback = New NetworkNodes.DataLinkNode.MacroCallback(AddressOf FinishedScanningHandle)
             If Me.InvokeRequired Then
-                Dim d As New Callback4(AddressOf UpdateWarningaArea)
+                Dim d As New WarningAreaCallback(AddressOf UpdateWarningaArea)
                 Me.BeginInvoke(d, New Object() {"Scanning Network", True})
             Else
                 UpdateWarningaArea("Scanning Network", True)
@@ -312,7 +312,7 @@ Partial Public Class DM2200MasterFrm
     Public Sub FinishedScanningHandle(ByVal MacroDesc As String, ByVal Is_Successful As Boolean)
         If Is_Successful Then
             If Me.InvokeRequired Then
-                Dim d As New Callback2(AddressOf FinishedScanning)
+                Dim d As New NoArgumentCallback(AddressOf FinishedScanning)
                 Me.BeginInvoke(d)
             Else
                 FinishedScanning()
@@ -334,7 +334,7 @@ Partial Public Class DM2200MasterFrm
         Next
 
         If Me.InvokeRequired Then
-            Dim d As New Callback4(AddressOf UpdateWarningaArea)
+            Dim d As New WarningAreaCallback(AddressOf UpdateWarningaArea)
             ' The label is hidden, so the text passed here is not seen.
             Me.BeginInvoke(d, New Object() {"Scanning Network", False})
         Else
@@ -376,7 +376,7 @@ Partial Public Class DM2200MasterFrm
             MessageBox.Show("Error configuring the master.")
         End If
         If Me.InvokeRequired Then
-            Dim c As New Callback2(AddressOf UnLockCursor)
+            Dim c As New NoArgumentCallback(AddressOf UnLockCursor)
             Me.BeginInvoke(c)
         Else
 
@@ -594,7 +594,7 @@ Partial Public Class DM2200MasterFrm
     Private Sub PollingCyclingCallback(ByVal str As String, ByVal pass As Boolean)
         ' Polling callbacks only hide the "Polling" label, on the UI thread.
         If Me.InvokeRequired Then
-            Dim d As New Callback4(AddressOf UpdateWarningaArea)
+            Dim d As New WarningAreaCallback(AddressOf UpdateWarningaArea)
             Me.BeginInvoke(d, New Object() {"", False})
         Else
             UpdateWarningaArea("", False)

@@ -397,7 +397,7 @@ Partial Public Class DM2200MasterFrm
         ' the form's thread with BeginInvoke. The cursor is unlocked whether or not the macro
         ' succeeded.
         If Me.InvokeRequired Then
-            Dim d As New Callback2(AddressOf UnLockCursor)
+            Dim d As New NoArgumentCallback(AddressOf UnLockCursor)
             Me.BeginInvoke(d)
         Else
             UnLockCursor()
@@ -434,7 +434,7 @@ Partial Public Class DM2200MasterFrm
         ' the form's thread with BeginInvoke. The cursor is unlocked whether or not the macro
         ' succeeded.
         If Me.InvokeRequired Then
-            Dim d As New Callback2(AddressOf UnLockCursor)
+            Dim d As New NoArgumentCallback(AddressOf UnLockCursor)
             Me.BeginInvoke(d)
         Else
             UnLockCursor()
@@ -501,18 +501,18 @@ Partial Public Class DM2200MasterFrm
 
 
     ''' <summary>
-    ''' Delegate signatures for cross-thread calls. Callback2 takes no arguments, which matches
+    ''' Delegate signatures for cross-thread calls. NoArgumentCallback matches
     ''' UnLockCursor for BeginInvoke.
     ''' </summary>
     Public Delegate Sub NewSensorReportEventHandler(ByVal output As ProtocolPackets.MessageOutput)
 
     Public Delegate Sub Callback(ByRef O As Object, ByVal ClockTicks As Long)
-    Public Delegate Sub Callback2()
-    Public Delegate Sub Callback3(ByVal o As Object)
+    Public Delegate Sub NoArgumentCallback()
+    Public Delegate Sub ObjectCallback(ByVal o As Object)
 
-    Public Delegate Sub Callback4(ByVal srt As String, ByVal visable As Boolean)
+    Public Delegate Sub WarningAreaCallback(ByVal str As String, ByVal visible As Boolean)
 
-    Public Delegate Sub Callback5(ByVal NodeID As String, ByVal Pin As String, ByVal AnaOrDig As String, ByVal Pass As Boolean, ByVal value As String)
+    Public Delegate Sub IOReadContCallback(ByVal NodeID As String, ByVal Pin As String, ByVal AnaOrDig As String, ByVal Pass As Boolean, ByVal value As String)
 
 
 #End Region
